@@ -351,7 +351,9 @@ Public Class mdiXmlToTxt
 
             Dim Imagen As Drawing.Bitmap
             Imagen = My.Resources.talvebexCfdi
-            Imagen.Save(strRuta + "\TALVEBEX_Tools\Xml To Txt\Logos\talvebexCfdi.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            Using archivo As FileStream = File.Create(strRuta + "\TALVEBEX_Tools\Xml To Txt\Logos\talvebexCfdi.jpg")
+                Imagen.Save(archivo, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
 
         End If
 

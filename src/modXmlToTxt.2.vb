@@ -17,7 +17,7 @@ Imports System.Configuration
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports System.Drawing.Imaging
 
-Module modXmlToTxt
+Partial Module modXmlToTxt
     Public ruta,
         NomArchivo,
         arrayDatos(30),
@@ -27,8 +27,7 @@ Module modXmlToTxt
         j,
         conceptos,
         count As Integer
-    Public strRuta,
-        licencia As String,
+    Public strRuta As String,
         query As String = "%SystemDrive%",
         cuentaImporte,
         cuentaBanco,
@@ -60,7 +59,7 @@ Module modXmlToTxt
     Public douTotalPagos, douEfectivoCritico, douEfectivo, douCheque, douTranElect, douTarjetaCredi, douMonederoElect, douDineroElect, douVales, douTarjetaDeb, douTarjetaServ, douOtros As Double
     Public claveRegistro As String
     Public dgvExcel As DataGridView
-    Public strconexion As String = "server=203.0.113.10;database=expedientes;User Id=usuario;password=<password>;Integrated Security=True"
+    Public strconexion As String = ConfigurationManager.AppSettings("conexion")
     Public files As String = ""
 
     Public Sub extraerXml()
@@ -74,9 +73,9 @@ Module modXmlToTxt
         CuentaIvaRetencion = ""
         CuentaIsrRetencion = ""
         cuentaIepsRetencion = ""
-        Dim historialDoc As Xml.XmlDocument = New Xml.XmlDocument
-        Dim historialEmisor As Xml.XmlNode
-        Dim historialComprobante As Xml.XmlNode
+        Dim historialDoc As XmlDocument = New XmlDocument
+        Dim historialEmisor As XmlNode
+        Dim historialComprobante As XmlNode
         Dim trasladoReader As XmlTextReader = New XmlTextReader(ruta)
         trasladoReader.XmlResolver = Nothing
         historialDoc.XmlResolver = Nothing
@@ -174,7 +173,7 @@ Module modXmlToTxt
 
 
                 Select Case trasladoReader.NodeType
-                    Case Xml.XmlNodeType.Element
+                    Case XmlNodeType.Element
 
                         If trasladoReader.Name = "cfdi:Traslado" Then
                             If trasladoReader.HasAttributes Then
@@ -205,10 +204,10 @@ Module modXmlToTxt
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.Text
+                    Case XmlNodeType.Text
                         Exit Select
 
-                    Case Xml.XmlNodeType.EndElement
+                    Case XmlNodeType.EndElement
                         Exit Select
                 End Select
             Loop
@@ -219,7 +218,7 @@ Module modXmlToTxt
 
                 Select Case trasladoReader.NodeType
 
-                    Case Xml.XmlNodeType.Element
+                    Case XmlNodeType.Element
 
                         If trasladoReader.Name = "cfdi:Retencion" Then
                             If trasladoReader.HasAttributes Then
@@ -250,11 +249,11 @@ Module modXmlToTxt
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.Text
+                    Case XmlNodeType.Text
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.EndElement
+                    Case XmlNodeType.EndElement
                         Exit Select
 
                 End Select
@@ -364,7 +363,7 @@ Module modXmlToTxt
 
 
                 Select Case trasladoReader.NodeType
-                    Case Xml.XmlNodeType.Element
+                    Case XmlNodeType.Element
 
                         If trasladoReader.Name = "cfdi:Traslado" Then
                             If trasladoReader.HasAttributes Then
@@ -395,10 +394,10 @@ Module modXmlToTxt
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.Text
+                    Case XmlNodeType.Text
                         Exit Select
 
-                    Case Xml.XmlNodeType.EndElement
+                    Case XmlNodeType.EndElement
                         Exit Select
                 End Select
             Loop
@@ -409,7 +408,7 @@ Module modXmlToTxt
 
                 Select Case trasladoReader.NodeType
 
-                    Case Xml.XmlNodeType.Element
+                    Case XmlNodeType.Element
 
                         If trasladoReader.Name = "cfdi:Retencion" Then
                             If trasladoReader.HasAttributes Then
@@ -440,11 +439,11 @@ Module modXmlToTxt
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.Text
+                    Case XmlNodeType.Text
 
                         Exit Select
 
-                    Case Xml.XmlNodeType.EndElement
+                    Case XmlNodeType.EndElement
                         Exit Select
 
                 End Select
@@ -1237,7 +1236,7 @@ Module modXmlToTxt
 
     Public Sub pdf_formasPago()
         Dim fs As FileStream
-        Dim documento As New Document(PageSize.LETTER, 30, 30, 100, 30)
+        Dim documento As New Document(iTextSharp.text.PageSize.LETTER, 30, 30, 100, 30)
         Dim pw As PdfWriter
         Dim cb As PdfContentByte
         Dim bf As BaseFont
@@ -1534,7 +1533,7 @@ Module modXmlToTxt
 
             cb.EndText()  'Fin del texto.
             Dim LogoImage As iTextSharp.text.Image
-            LogoImage = iTextSharp.text.Image.GetInstance(My.Resources.talvebexNombre, Drawing.Imaging.ImageFormat.Png)
+            LogoImage = iTextSharp.text.Image.GetInstance(CType(New ImageConverter().ConvertTo(My.Resources.talvebexNombre, GetType(Byte())), Byte()))
             LogoImage.SetAbsolutePosition(50, 710)
             LogoImage.ScaleAbsoluteWidth(200.0F)
             LogoImage.ScaleAbsoluteHeight(57.0F)

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 
-Module modXmlToTxt
+Partial Module modXmlToTxt
 
     Public Structure Empresa
         Dim Id_empresa As Integer
