@@ -250,6 +250,13 @@ Public Class frmRegistro
             Else
                 Dim opc As MsgBoxResult = MsgBox("Ya Existe el Registro, ¿Deceas actualizar tus informacion en sistema? , verifica que tus datos sean exactamente iguales a tu registro pasado y el mismo EQUIPO", MsgBoxStyle.YesNo, "Nuevo Registro")
                 If opc <> MsgBoxResult.No Then
+                    con.CommandText = "UPDATE registro_tools SET NOMBRE = @nombre, TELEFONO = @telefono, EQUIPO = @equipo WHERE CORREO = @correo"
+                    con.Parameters.Clear()
+                    con.Parameters.AddWithValue("@nombre", txtNombre.Text)
+                    con.Parameters.AddWithValue("@telefono", txtTelefono.Text)
+                    con.Parameters.AddWithValue("@equipo", System.Security.Principal.WindowsIdentity.GetCurrent.Name)
+                    con.Parameters.AddWithValue("@correo", txtEmail.Text.Trim)
+                    con.ExecuteNonQuery()
                     strDatos = System.Security.Principal.WindowsIdentity.GetCurrent.Name & "/" & txtNombre.Text & "/" & txtTelefono.Text & "/" & txtEmail.Text
                     CambiarUltimoUsuario("clave", strDatos)
 

@@ -1090,7 +1090,7 @@ Partial Module modXmlToTxt
             Dim writer As New StreamWriter(Rutadestino)
             With frmXmlToTxt.dgvXml
                 For i = 0 To CInt(.RowCount - 1)
-                    linea = .Rows(i).Cells(0).Value & ";" & .Rows(i).Cells(1).Value & ";" & .Rows(i).Cells(2).Value & ";" & .Rows(i).Cells(3).Value & ";" & .Rows(i).Cells(4).Value & ";" & .Rows(i).Cells(5).Value & ";" & .Rows(i).Cells(6).Value & ";" & .Rows(i).Cells(7).Value & ";" & .Rows(i).Cells(8).Value & ";" & .Rows(i).Cells(9).Value & ";" & .Rows(i).Cells(10).Value & ";" & .Rows(i).Cells(11).Value & ";" & .Rows(i).Cells(12).Value & ";" & .Rows(i).Cells(13).Value & ";" & .Rows(i).Cells(14).Value & ";" & .Rows(i).Cells(15).Value & ";" & .Rows(i).Cells(16).Value & ";" & .Rows(i).Cells(17).Value & ";" & .Rows(i).Cells(18).Value & ";" & .Rows(i).Cells(19).Value & ";" & .Rows(i).Cells(20).Value & ";" & .Rows(i).Cells(21).Value & ";" & .Rows(i).Cells(22).Value & ";" & .Rows(i).Cells(23).Value & ";" & .Rows(i).Cells(24).Value & ";" & .Rows(i).Cells(25).Value & ";" & .Rows(i).Cells(26).Value & ";" & .Rows(i).Cells(27).Value & ";" & .Rows(i).Cells(28).Value & ";" & .Rows(i).Cells(29).Value & ";" & .Rows(i).Cells(30).Value & ";"
+                    linea = .Rows(i).Cells(0).Value & ";" & .Rows(i).Cells(1).Value & ";" & .Rows(i).Cells(2).Value & ";" & .Rows(i).Cells(3).Value & ";" & .Rows(i).Cells(4).Value & ";" & .Rows(i).Cells(5).Value & ";" & .Rows(i).Cells(6).Value & ";" & .Rows(i).Cells(7).Value & ";" & .Rows(i).Cells(8).Value & ";" & .Rows(i).Cells(9).Value & ";" & .Rows(i).Cells(10).Value & ";" & .Rows(i).Cells(11).Value & ";" & .Rows(i).Cells(12).Value & ";" & .Rows(i).Cells(13).Value & ";" & .Rows(i).Cells(14).Value & ";" & .Rows(i).Cells(15).Value & ";" & .Rows(i).Cells(16).Value & ";" & .Rows(i).Cells(17).Value & ";" & .Rows(i).Cells(18).Value & ";" & .Rows(i).Cells(19).Value & ";" & .Rows(i).Cells(20).Value & ";" & .Rows(i).Cells(21).Value & ";" & .Rows(i).Cells(22).Value & ";" & .Rows(i).Cells(23).Value & ";" & .Rows(i).Cells(24).Value & ";" & .Rows(i).Cells(25).Value & ";" & .Rows(i).Cells(26).Value & ";" & .Rows(i).Cells(27).Value & ";" & .Rows(i).Cells(28).Value & ";" & .Rows(i).Cells(29).Value & ";" & .Rows(i).Cells(30).Value & ";" & .Rows(i).Cells(31).Value
                     writer.WriteLine(linea)
                 Next
                 MsgBox("Borrador generado exitosamente.")
@@ -1271,7 +1271,7 @@ Partial Module modXmlToTxt
                 .ChartArea = ChartArea1.Name 'Vincula la serie al area
                 .ChartType = DataVisualization.Charting.SeriesChartType.Pie
                 .Points.AddXY("Critico %" & vbNewLine & Math.Round(douEfectivoCritico * 100 / douTotalPagos, 2), douEfectivoCritico)
-                .Points.AddXY("Otros %" & vbNewLine & Math.Round((douTotalPagos - douEfectivoCritico) * 100 / douTotalPagos, 2), douTotalPagos)
+                .Points.AddXY("Otros %" & vbNewLine & Math.Round((douTotalPagos - douEfectivoCritico) * 100 / douTotalPagos, 2), douTotalPagos - douEfectivoCritico)
 
             End With
             Dim Legend1 As Legend
