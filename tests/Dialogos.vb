@@ -12,6 +12,8 @@ Friend Class Dialogos
     Public ReadOnly Mensajes As New List(Of String)
     Private ReadOnly respuestas As New Queue(Of Object)
     Private WithEvents reloj As New Timer With {.Interval = 50}
+    Private vista As Form
+    Private vistaDesde As Date
 
     Public Sub New(ParamArray respuestas() As Object)
         For Each respuesta In respuestas
@@ -41,6 +43,9 @@ Friend Class Dialogos
             Mensajes.Add(CStr(Campo(ventana, "msgbox_text")))
             ventana.DialogResult = Siguiente(DialogResult.OK)
         ElseIf ventana.GetType().Name = "DialogForm" Then
+            ' The dialog's thumbnail thread must be done before Open is clicked; Mono deadlocks otherwise.
+            If ventana IsNot vista Then vista = ventana : vistaDesde = Now
+            If Now < vistaDesde.AddSeconds(1) Then Return
             Dim dialogo As Object = Campo(ventana, "owner")
             Dim nombre As String = Siguiente(Of String)(Nothing)
             CType(Campo(dialogo, "fileNameComboBox"), ComboBox).Text = nombre
