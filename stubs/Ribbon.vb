@@ -3,7 +3,6 @@
 ' a strip of tabs docked at the top, each tab showing its titled panels of buttons, and an orb
 ' that drops down its menu items. Buttons and menu items are plain WinForms controls, so Click,
 ' Enabled, Text and Image behave as they do there.
-Imports System.ComponentModel
 Imports System.Drawing
 
 Namespace System.Windows.Forms
@@ -57,7 +56,6 @@ Namespace System.Windows.Forms
             AddHandler tab.TextChanged, Sub() opener.Text = tab.Text
             AddHandler opener.Click, Sub() tab.BringToFront()
             header.Controls.Add(opener)
-            If body.Controls.Count = 1 Then tab.BringToFront() Else tab.SendToBack()
         End Sub
     End Class
 
