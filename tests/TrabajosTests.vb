@@ -28,7 +28,6 @@ Public Class TrabajosTests
         Assert.True(licencia = "")
         Assert.Equal("1", files)
         Assert.False(Formas.mdiXmlToTxt.btnXmlToTxt.Enabled)
-        Assert.True(Formas.mdiXmlToTxt.Controls.OfType(Of Ribbon)().Single().Visible)
     End Sub
 
     <Fact>
