@@ -201,8 +201,9 @@ Public Class TrabajosTests
     Public Sub J11_NumCuentas_GuardaYCargaLasCuentas()
         Dim mdi As mdiXmlToTxt = Iniciar()
         mdi.btnNumCuentas.PerformClick()
+        Dim cajasDe = Function(f As frmNumCuentas) New TextBox() {f.txtCuentaImporte, f.txtCuentaBanco, f.txtCuentaIva, f.txtCuentaIsr, f.txtCuentaIeps, f.txtIvaRetenciones, f.txtIsrRetenciones, f.txtIepsRetenciones}
         Dim cuentas As frmNumCuentas = Formas.frmNumCuentas
-        Dim cajas As TextBox() = {cuentas.txtCuentaImporte, cuentas.txtCuentaBanco, cuentas.txtCuentaIva, cuentas.txtCuentaIsr, cuentas.txtCuentaIeps, cuentas.txtIvaRetenciones, cuentas.txtIsrRetenciones, cuentas.txtIepsRetenciones}
+        Dim cajas As TextBox() = cajasDe(cuentas)
         For k As Integer = 0 To cajas.Length - 1
             cajas(k).Text = "10" & k
         Next
@@ -210,9 +211,7 @@ Public Class TrabajosTests
         cuentas.Close()
         Assert.False(mdi.btnGuardarCuentas.Enabled)
         mdi.btnNumCuentas.PerformClick()
-        cuentas = Formas.frmNumCuentas
-        cajas = {cuentas.txtCuentaImporte, cuentas.txtCuentaBanco, cuentas.txtCuentaIva, cuentas.txtCuentaIsr, cuentas.txtCuentaIeps, cuentas.txtIvaRetenciones, cuentas.txtIsrRetenciones, cuentas.txtIepsRetenciones}
-        Assert.Equal({"100", "101", "102", "103", "104", "105", "106", "107"}, cajas.Select(Function(c) c.Text))
+        Assert.Equal({"100", "101", "102", "103", "104", "105", "106", "107"}, cajasDe(Formas.frmNumCuentas).Select(Function(c) c.Text))
         Assert.Equal("107", Configuration.ConfigurationManager.AppSettings("cuentaIepsRetencion"))
     End Sub
 
