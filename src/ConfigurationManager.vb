@@ -20,7 +20,9 @@ Public NotInheritable Class ConfigurationManager
 
     Public Shared Sub RefreshSection(ByVal sectionName As String)
         System.Configuration.ConfigurationManager.RefreshSection(sectionName)
-        Dim sistema As Object = GetType(System.Configuration.ConfigurationManager).GetField("configSystem", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim campo As FieldInfo = GetType(System.Configuration.ConfigurationManager).GetField("configSystem", BindingFlags.NonPublic Or BindingFlags.Static)
+        If campo Is Nothing Then Return
+        Dim sistema As Object = campo.GetValue(Nothing)
         Dim cache As FieldInfo = sistema.GetType().GetField("cfg", BindingFlags.NonPublic Or BindingFlags.Instance)
         If cache IsNot Nothing Then cache.SetValue(sistema, Nothing)
     End Sub
