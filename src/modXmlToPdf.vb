@@ -670,17 +670,16 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 12, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 32, 0)
-                            ' The percentage label divides the tax by SubTotal reduced by
-                            ' Descuento, with Descuento taken as a percentage of SubTotal. For
-                            ' example, SubTotal 1000, Descuento 0 and IVA 160 give 160 × 100 /
-                            ' 1000 = 16, shown as "IVA 16%". The values are Decimal, so a zero
-                            ' divisor (SubTotal 0) throws DivideByZeroException. The outer Catch
-                            ' then aborts the whole PDF. Math.Round on Decimal rounds halves to
-                            ' even.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 52, 0)
+                            ' The percentage label divides the tax by SubTotal less the
+                            ' Descuento amount. For example, SubTotal 1000, Descuento 0 and IVA
+                            ' 160 give 160 × 100 / 1000 = 16, shown as "IVA 16%". The values are
+                            ' Decimal, so a zero divisor (Descuento equal to SubTotal) throws
+                            ' DivideByZeroException. The outer Catch then aborts the whole PDF.
+                            ' Math.Round on Decimal rounds halves to even.
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -762,10 +761,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -960,9 +959,9 @@ Module modXmlToPdf
                         Catch ex As Exception
                         End Try
                         Try
-                            ' Same layout as the 3.2 string. Note it still reads the lowercase
-                            ' sello and noCertificadoSAT attributes.
-                            Cadena = "││" + "1.0" + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("FechaTimbrado").Value + "│" + doc("cfdi:Comprobante").Attributes("sello").Value + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("noCertificadoSAT").Value + "││"
+                            ' Same layout as the 3.2 string, with the 3.3 names Sello and
+                            ' NoCertificadoSAT.
+                            Cadena = "││" + "1.0" + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("FechaTimbrado").Value + "│" + doc("cfdi:Comprobante").Attributes("Sello").Value + "│" + doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("NoCertificadoSAT").Value + "││"
                         Catch ex As Exception
                         End Try
                         strPlantilla = ConfigurationManager.AppSettings("plantilla").ToString
@@ -1345,12 +1344,12 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 32, 0)
                             ' Same percentage formula as the 3.2 branch. For example, SubTotal
-                            ' 2000, Descuento 0 and IVA 320 give "IVA 16%". A zero SubTotal raises
+                            ' 2000, Descuento 0 and IVA 320 give "IVA 16%". A zero divisor raises
                             ' DivideByZeroException and aborts the PDF.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -1424,10 +1423,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - ((vSubTotal * (vDescuento / 100)))), 2)) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)

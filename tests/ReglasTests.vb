@@ -45,14 +45,14 @@ Public Class ReglasTests
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim logo As String = Carpeta & "\TALVEBEX_Tools\Xml To Txt\Logos\talvebexCfdi.jpg"
         Ajustar("rutalogo", logo)
-        For Each nombre In {"cfdi32.xml", "sintimbre.xml"}
-            File.Copy(Path.Combine(Datos, nombre), Path.Combine(Carpeta, nombre))
-        Next
+        File.Copy(Path.Combine(Datos, "sintimbre.xml"), Path.Combine(Carpeta, "sintimbre.xml"))
+        File.WriteAllText(Path.Combine(Carpeta, "cfdi32.xml"), File.ReadAllText(Path.Combine(Datos, "cfdi32.xml")).Replace("subTotal=", "descuento=""200.00"" subTotal="))
         Dim mensajes As List(Of String) = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, Path.Combine(Carpeta, "cfdi32.xml"), DialogResult.No)
         Assert.Equal("Se generaron 1 PDFs correctamente en la ruta: " & Carpeta, mensajes.Last())
         Dim texto As String = TextoPdf(Path.Combine(Carpeta, "cfdi32.pdf"))
         Assert.Contains("Ver. del comprobante: 3.2", texto)
         Assert.Contains("(MIL CIENTO SESENTA PESOS 00/100 M.N.)", texto)
+        Assert.Contains("(IVA 20%)", texto)
         Assert.Contains("0.49804 0 0 rg", texto)
         Assert.Matches(" Do\b", texto)
         mensajes = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, Path.Combine(Carpeta, "sintimbre.xml"), DialogResult.No)

@@ -175,6 +175,9 @@ Public Class TrabajosTests
         Assert.Contains("(DOS MIL SESENTA Y SIETE PESOS 00/100 M.N.)", texto)
         Assert.Contains("(RFC EMISOR: CCC010101CCC)", texto)
         Assert.Contains("Ver. del comprobante: 3.3", texto)
+        Assert.Contains("(IVA 16%)", texto)
+        Assert.Contains("(ISR Ret 10%)", texto)
+        Assert.Contains("(1.066666666-7777-8888-9999-0000000000002018-03-15T12:01:00SELLO3300001000000400000002)", texto)
     End Sub
 
     <Fact>
