@@ -108,11 +108,12 @@ Public Class frmXmlToTxt
     ''' <summary>
     ''' Balance check for the clicked row: Importe + IVA + ISR + IEPS − IVA Retenido − ISR Retenido
     ''' − IEPS Retenido must equal Total. For example, 100 + 16 + 0 + 0 − 0 − 0 − 0 = 116 against a
-    ''' Total of 116 gives green. An empty cell (Nothing) counts as 0, and non-numeric text makes
-    ''' CDec throw.
+    ''' Total of 116 gives green. An empty cell (Nothing, or emptied by an edit) counts as 0, and
+    ''' non-numeric text makes CDec throw. A click on an empty grid does nothing.
     ''' </summary>
     Private Sub dgvXml_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvXml.CellClick
-        If CDec(dgvXml.CurrentRow.Cells(14).Value) + CDec(dgvXml.CurrentRow.Cells(16).Value) + CDec(dgvXml.CurrentRow.Cells(18).Value) + CDec(dgvXml.CurrentRow.Cells(20).Value) - CDec(dgvXml.CurrentRow.Cells(22).Value) - CDec(dgvXml.CurrentRow.Cells(24).Value) - CDec(dgvXml.CurrentRow.Cells(26).Value) = CDec(dgvXml.CurrentRow.Cells(12).Value) Then
+        If dgvXml.RowCount = 0 Then Exit Sub
+        If Importe(14) + Importe(16) + Importe(18) + Importe(20) - Importe(22) - Importe(24) - Importe(26) = Importe(12) Then
             txtTotal.BackColor = Color.LimeGreen
         Else
             txtTotal.BackColor = Color.Red
@@ -127,6 +128,15 @@ Public Class frmXmlToTxt
         mdiXmlToTxt.btnProducto.Enabled = True
         mdiXmlToTxt.btnDivision.Enabled = True
     End Sub
+
+    ''' <summary>
+    ''' The current row's amount in the given column. An edit that empties a cell leaves "" or
+    ''' DBNull in it, which counts as 0 like Nothing.
+    ''' </summary>
+    Private Function Importe(columna As Integer) As Decimal
+        If Convert.ToString(dgvXml.CurrentRow.Cells(columna).Value) = "" Then Return 0
+        Return CDec(dgvXml.CurrentRow.Cells(columna).Value)
+    End Function
 
     ''' <summary>
     ''' The colour describes only the last clicked row, so it is cleared when the grid loses focus.
@@ -144,6 +154,11 @@ Public Class frmXmlToTxt
         If dgvXml.RowCount <> 0 Then
             dgvXml.CurrentRow.Cells(1).Value = Index + 1
         End If
+        ' Clearing the columns also drops the rows, so their values are kept and added back below.
+        Dim filas As New List(Of Object())
+        For Each fila As DataGridViewRow In dgvXml.Rows
+            filas.Add(fila.Cells.Cast(Of DataGridViewCell)().Select(Function(celda) celda.Value).ToArray())
+        Next
         ' Ingresos layout: the bank account is debited (Cargo), while income and taxes are
         ' credited (Abono). Withholdings go to Cargo.
         If cboTipoPoliza.SelectedIndex = 0 Then
@@ -235,6 +250,7 @@ Public Class frmXmlToTxt
             dgvXml.Columns.Add("Num. de Cta", "Num. de Cta")
             dgvXml.Columns.Add("Metodo Pago", "Metodo Pago")
         End If
+        If dgvXml.RowCount = 0 Then filas.ForEach(Sub(valores) dgvXml.Rows.Add(valores))
     End Sub
     Private Sub txtNumPoliza_TextChanged(sender As Object, e As EventArgs) Handles txtNumPoliza.TextChanged
         ' CurrentRow is Nothing when the grid has no rows, hence the guard.
@@ -256,14 +272,21 @@ Public Class frmXmlToTxt
                 Dim columnSplitter As Char() = New Char(0) {Microsoft.VisualBasic.ChrW(9)}
                 'get the text from clipboard
                 Dim dataInClipboard As IDataObject = Clipboard.GetDataObject()
-                ' Requires text on the clipboard; without it this is Nothing and the Split below
-                ' fails.
+                ' Nothing when the clipboard holds no text (an image or files); then nothing is pasted.
                 Dim stringInClipboard As String = CStr(dataInClipboard.GetData(DataFormats.Text))
+                If stringInClipboard Is Nothing Then Exit Sub
                 'split it into lines
                 Dim rowsInClipboard As String() = stringInClipboard.Split(rowSplitter, StringSplitOptions.RemoveEmptyEntries)
                 'get the row and column of selected cell in grid
                 Dim r As Integer = DiCell.RowIndex
                 Dim c As Integer = DiCell.ColumnIndex
+                ' A single value goes into every selected cell; a block of values is pasted once, at
+                ' the top-left selected cell.
+                Dim bloque As Boolean = rowsInClipboard.Length > 1 OrElse stringInClipboard.Contains(vbTab)
+                If bloque Then
+                    r = dgvXml.SelectedCells.Cast(Of DataGridViewCell)().Min(Function(celda) celda.RowIndex)
+                    c = dgvXml.SelectedCells.Cast(Of DataGridViewCell)().Min(Function(celda) celda.ColumnIndex)
+                End If
                 'add rows into grid to fit clipboard lines
                 If (dgvXml.Rows.Count < (r + rowsInClipboard.Length)) Then
                     dgvXml.Rows.Add(r + rowsInClipboard.Length - dgvXml.Rows.Count)
@@ -284,6 +307,7 @@ Public Class frmXmlToTxt
                     End While
                     iRow += 1
                 End While
+                If bloque Then Exit For
             Next
         End If
     End Sub

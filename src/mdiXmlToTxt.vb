@@ -145,7 +145,7 @@ Public Class mdiXmlToTxt
                     For Each strArchivo In strArchivos
                         Try
                             ruta = strArchivo
-                            NomArchivo = Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName)
+                            NomArchivo = Path.GetFileNameWithoutExtension(strArchivo)
                             extraerXml()
                         Catch ex As Exception
                             strProceso = Format(Date.Today, "dd-MM-yyyy")
@@ -273,7 +273,7 @@ Public Class mdiXmlToTxt
     Private Sub btnGenerarXls_Click(sender As Object, e As EventArgs) Handles btnGenerarXls.Click
         MsgBox("Se esta generando el documento en Excel, no cerrar la aplicacion hasta que finalice", MsgBoxStyle.Information, "Generacion de Excel")
         dgvExcel = frmXmlToTxt.dgvXml
-        Me.bgWorkExcel.RunWorkerAsync(10000)
+        If Not Me.bgWorkExcel.IsBusy Then Me.bgWorkExcel.RunWorkerAsync(10000)
     End Sub
 
     Private Sub btnGuardarBorrador_Click(sender As Object, e As EventArgs) Handles btnGuardarBorrador.Click

@@ -302,15 +302,14 @@ Module modXmlToPdf
                         vIEPS = 0.00
                         ' This reader was opened above but not read yet, because doc.Load read the
                         ' file on its own. So this pass starts at the top of the document. It
-                        ' visits every cfdi:Traslado in document order, both those inside each
-                        ' Concepto and the summary ones. Each match overwrites vIVA or vIEPS
-                        ' rather than adding to it, so the value left is the one from the last
-                        ' Traslado of that tax.
+                        ' visits every cfdi:Traslado in document order and adds each importe to
+                        ' vIVA or vIEPS, so an invoice with several rates of a tax gets their sum.
                         While reader.Read
                             Select Case reader.NodeType
                                 Case XmlNodeType.Element
                                     If reader.Name = "cfdi:Traslado" Then
                                         If reader.HasAttributes Then
+                                            vImporte = 0
                                             While reader.MoveToNextAttribute
                                                 If reader.Name = "impuesto" Then
                                                     vImpuesto = reader.Value
@@ -319,16 +318,14 @@ Module modXmlToPdf
                                                     vImporte = reader.Value
                                                 End If
                                             End While
-                                            ' vImpuesto and vImporte are not cleared between
-                                            ' elements. A Traslado that lacks one of the two
-                                            ' attributes is paired with the value left by the
-                                            ' previous Traslado. ISR transfers are skipped.
+                                            ' vImporte is cleared for each element, so a Traslado
+                                            ' without importe adds 0. ISR transfers are skipped.
                                             If vImpuesto = "IVA" Then
-                                                vIVA = vImporte
+                                                vIVA += CDec(vImporte)
                                             ElseIf vImpuesto = "ISR" Then
                                                 Continue While
                                             ElseIf vImpuesto = "IEPS" Then
-                                                vIEPS = vImporte
+                                                vIEPS += CDec(vImporte)
                                             End If
                                         End If
                                     End If
@@ -336,6 +333,7 @@ Module modXmlToPdf
                                 Case XmlNodeType.EndElement
                             End Select
                         End While
+                        reader.Close()
                         vImpuesto = ""
                         vImporte = 0
                         vIVARetenido = 0.00
@@ -350,6 +348,7 @@ Module modXmlToPdf
                                 Case XmlNodeType.Element
                                     If reader.Name = "cfdi:Retencion" Then
                                         If reader.HasAttributes Then
+                                            vImporte = 0
                                             While reader.MoveToNextAttribute
                                                 If reader.Name = "impuesto" Then
                                                     vImpuesto = reader.Value
@@ -358,12 +357,12 @@ Module modXmlToPdf
                                                     vImporte = reader.Value
                                                 End If
                                             End While
-                                            ' Like the Traslado pass, the last Retencion of each
-                                            ' tax wins. IEPS withholdings are not kept.
+                                            ' Like the Traslado pass, the Retenciones of each tax
+                                            ' are added up. IEPS withholdings are not kept.
                                             If vImpuesto = "IVA" Then
-                                                vIVARetenido = vImporte
+                                                vIVARetenido += CDec(vImporte)
                                             ElseIf vImpuesto = "ISR" Then
-                                                vISRRetenido = vImporte
+                                                vISRRetenido += CDec(vImporte)
                                             ElseIf vImpuesto = "IEPS" Then
                                                 Continue While
                                             End If
@@ -373,6 +372,7 @@ Module modXmlToPdf
                                 Case XmlNodeType.EndElement
                             End Select
                         End While
+                        reader.Close()
                         ' Crea documento PDF y demás configuraciones iniciales.
                         ' Graba el archivo PDF en el mismo directorio donde se encontró el XML.
                         Dim FileStream As System.IO.FileStream = System.IO.File.Create(pathFolder + "\" + NombreXml + ".pdf")
@@ -434,11 +434,11 @@ Module modXmlToPdf
                         Caja_pdf.LineTo(40, 575)
                         Caja_pdf.ClosePathStroke()
 
-                        ' Optional image. When the file is absent nothing is drawn. When present
-                        ' it is stretched to 92 × 92 points with its lower-left corner at (195,
-                        ' 583).
-                        If File.Exists(pathArchivo + "\codigo.jpg") Then
-                            displayCode = Image.GetInstance(pathArchivo + "\codigo.jpg")
+                        ' Optional image codigo.jpg in the XML's folder. When the file is absent
+                        ' nothing is drawn. When present it is stretched to 92 × 92 points with its
+                        ' lower-left corner at (195, 583).
+                        If File.Exists(Path.GetDirectoryName(pathArchivo) + "\codigo.jpg") Then
+                            displayCode = Image.GetInstance(Path.GetDirectoryName(pathArchivo) + "\codigo.jpg")
                             displayCode.SetAbsolutePosition(195, 583)
                             displayCode.ScaleAbsoluteWidth(92)
                             displayCode.ScaleAbsoluteHeight(92)
@@ -588,10 +588,9 @@ Module modXmlToPdf
                                                         If Yaux > 150 Then
                                                             Reng(i) = Mid(reader2.Value, (1 + i * 68), 68)
                                                             Caja_pdf.ShowTextAligned(0, Reng(i).Trim, 130, Yfact, 0)
-                                                            ' In this branch Yfact and Yaux step down 10 per
-                                                            ' line only when the description needs three or more
-                                                            ' lines.
-                                                            If veces - 1 > 1 Then
+                                                            ' Yfact and Yaux step down 10 per line when the
+                                                            ' description needs two or more lines.
+                                                            If veces > 1 Then
                                                                 Yfact = Yfact - 10
                                                                 Yaux = Yaux - 10
                                                             End If
@@ -609,7 +608,7 @@ Module modXmlToPdf
                                                             Caja_pdf.SetFontAndSize(Fuente, 7)
                                                             Reng(i) = Mid(reader2.Value, (1 + i * 68), 68)
                                                             Caja_pdf.ShowTextAligned(0, Reng(i).Trim, 130, Yfact, 0)
-                                                            If veces - 1 > 1 Then
+                                                            If veces > 1 Then
                                                                 Yfact = Yfact - 10
                                                                 Yaux = Yaux - 10
                                                             End If
@@ -636,6 +635,7 @@ Module modXmlToPdf
                                     End If
                             End Select
                         End While
+                        reader2.Close()
                         Fuente = FontFactory.GetFont("Helvetica", 12, 0).BaseFont
                         Caja_pdf.SetFontAndSize(Fuente, 8)
                         ' The totals block goes on the current page only while the cursor is above
@@ -672,14 +672,13 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 32, 0)
                             ' The percentage label divides the tax by SubTotal less the
                             ' Descuento amount. For example, SubTotal 1000, Descuento 0 and IVA
-                            ' 160 give 160 × 100 / 1000 = 16, shown as "IVA 16%". The values are
-                            ' Decimal, so a zero divisor (Descuento equal to SubTotal) throws
-                            ' DivideByZeroException. The outer Catch then aborts the whole PDF.
-                            ' Math.Round on Decimal rounds halves to even.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
+                            ' 160 give 160 × 100 / 1000 = 16, shown as "IVA 16%". A zero divisor
+                            ' (Descuento equal to SubTotal, or a payment receipt with SubTotal 0)
+                            ' shows 0%. Math.Round on Decimal rounds halves to even.
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -761,10 +760,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -905,6 +904,7 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(0, "Fecha y Hora de Certificación: ", 410, Yaux - 42, 0)
                             Caja_pdf.ShowTextAligned(0, doc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("FechaTimbrado").Value, 410, Yaux - 54, 0)
                             Caja_pdf.ShowTextAligned(0, "No. de Serie del Certificado del CSD: ", 410, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(0, doc("cfdi:Comprobante").Attributes("noCertificado").Value, 410, Yaux - 84, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Yfact = Yaux - 37 - 12
                             Caja_pdf.MoveTo(40, Yaux - 39)
@@ -1028,12 +1028,14 @@ Module modXmlToPdf
                         vIEPS = 0.00
                         ' As in 3.2, this is the first read of this reader, so the pass starts at
                         ' the top. In 3.3 the Impuesto attribute holds a code, and the branches
-                        ' below map 002 to IVA, 001 to ISR and 003 to IEPS.
+                        ' below map 002 to IVA, 001 to ISR and 003 to IEPS. Each Concepto repeats
+                        ' its own taxes, so only the summary ones (depth 3) are added up.
                         While reader.Read
                             Select Case reader.NodeType
                                 Case XmlNodeType.Element
-                                    If reader.Name = "cfdi:Traslado" Then
+                                    If reader.Name = "cfdi:Traslado" AndAlso reader.Depth = 3 Then
                                         If reader.HasAttributes Then
+                                            vImporte_33 = 0
                                             While reader.MoveToNextAttribute
                                                 If reader.Name = "Impuesto" Then
                                                     vImpuesto_33 = reader.Value
@@ -1043,11 +1045,11 @@ Module modXmlToPdf
                                                 End If
                                             End While
                                             If vImpuesto_33 = "002" Then
-                                                vIVA = vImporte_33
+                                                vIVA += CDec(vImporte_33)
                                             ElseIf vImpuesto_33 = "001" Then
                                                 Continue While
                                             ElseIf vImpuesto_33 = "003" Then
-                                                vIEPS = vImporte_33
+                                                vIEPS += CDec(vImporte_33)
                                             End If
                                         End If
                                     End If
@@ -1055,6 +1057,7 @@ Module modXmlToPdf
                                 Case XmlNodeType.EndElement
                             End Select
                         End While
+                        reader.Close()
                         vImpuesto_33 = ""
                         vImporte_33 = 0
                         vIVARetenido = 0.00
@@ -1066,8 +1069,9 @@ Module modXmlToPdf
                         While reader.Read
                             Select Case reader.NodeType
                                 Case XmlNodeType.Element
-                                    If reader.Name = "cfdi:Retencion" Then
+                                    If reader.Name = "cfdi:Retencion" AndAlso reader.Depth = 3 Then
                                         If reader.HasAttributes Then
+                                            vImporte_33 = 0
                                             While reader.MoveToNextAttribute
                                                 If reader.Name = "Impuesto" Then
                                                     vImpuesto_33 = reader.Value
@@ -1077,9 +1081,9 @@ Module modXmlToPdf
                                                 End If
                                             End While
                                             If vImpuesto_33 = "002" Then
-                                                vIVARetenido = vImporte_33
+                                                vIVARetenido += CDec(vImporte_33)
                                             ElseIf vImpuesto_33 = "001" Then
-                                                vISRRetenido = vImporte_33
+                                                vISRRetenido += CDec(vImporte_33)
                                             ElseIf vImpuesto_33 = "003" Then
                                                 Continue While
                                             End If
@@ -1089,6 +1093,7 @@ Module modXmlToPdf
                                 Case XmlNodeType.EndElement
                             End Select
                         End While
+                        reader.Close()
                         ' Crea documento PDF y demás configuraciones iniciales.
                         ' Graba el archivo PDF en el mismo directorio donde se encontró el XML.
                         Dim FileStream As System.IO.FileStream = System.IO.File.Create(pathFolder + "\" + NombreXml + ".pdf")
@@ -1142,8 +1147,8 @@ Module modXmlToPdf
                         Caja_pdf.LineTo(40, 575)
                         Caja_pdf.ClosePathStroke()
 
-                        If File.Exists(pathArchivo + "\codigo.jpg") Then
-                            displayCode = Image.GetInstance(pathArchivo + "\codigo.jpg")
+                        If File.Exists(Path.GetDirectoryName(pathArchivo) + "\codigo.jpg") Then
+                            displayCode = Image.GetInstance(Path.GetDirectoryName(pathArchivo) + "\codigo.jpg")
                             displayCode.SetAbsolutePosition(195, 583)
                             displayCode.ScaleAbsoluteWidth(92)
                             displayCode.ScaleAbsoluteHeight(92)
@@ -1317,6 +1322,7 @@ Module modXmlToPdf
                                     End If
                             End Select
                         End While
+                        reader2.Close()
                         Fuente = FontFactory.GetFont("Helvetica", 12, 0).BaseFont
                         Caja_pdf.SetFontAndSize(Fuente, 8)
                         If Yaux > 100 Then
@@ -1346,10 +1352,10 @@ Module modXmlToPdf
                             ' Same percentage formula as the 3.2 branch. For example, SubTotal
                             ' 2000, Descuento 0 and IVA 320 give "IVA 16%". A zero divisor raises
                             ' DivideByZeroException and aborts the PDF.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -1423,10 +1429,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2)) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)

@@ -73,6 +73,7 @@ Partial Module modXmlToTxt
         CuentaIvaRetencion = ""
         CuentaIsrRetencion = ""
         cuentaIepsRetencion = ""
+        modXmlToPdf.version = ""
         Dim historialDoc As XmlDocument = New XmlDocument
         Dim historialEmisor As XmlNode
         Dim historialComprobante As XmlNode
@@ -177,6 +178,7 @@ Partial Module modXmlToTxt
 
                         If trasladoReader.Name = "cfdi:Traslado" Then
                             If trasladoReader.HasAttributes Then
+                                importeR = 0
                                 While (trasladoReader.MoveToNextAttribute)
 
                                     If trasladoReader.Name = "impuesto" Then
@@ -189,13 +191,13 @@ Partial Module modXmlToTxt
                                 End While
 
                                 If impuestoR = "IVA" Then
-                                    arrayDatos(12) = importeR
+                                    arrayDatos(12) = CDec(arrayDatos(12)) + CDec(importeR)
                                     cuentaIva = System.Configuration.ConfigurationManager.AppSettings("cuentaIva").ToString()
                                 ElseIf impuestoR = "ISR" Then
-                                    arrayDatos(13) = importeR
+                                    arrayDatos(13) = CDec(arrayDatos(13)) + CDec(importeR)
                                     cuentaIsr = System.Configuration.ConfigurationManager.AppSettings("cuentaIsr").ToString()
                                 ElseIf impuestoR = "IEPS" Then
-                                    arrayDatos(14) = importeR
+                                    arrayDatos(14) = CDec(arrayDatos(14)) + CDec(importeR)
                                     cuentaIeps = System.Configuration.ConfigurationManager.AppSettings("cuentaIeps").ToString()
                                 End If
 
@@ -211,6 +213,7 @@ Partial Module modXmlToTxt
                         Exit Select
                 End Select
             Loop
+            trasladoReader.Close()
             '15 16 17 Retenciones
             trasladoReader = New XmlTextReader(ruta)
             trasladoReader.XmlResolver = Nothing
@@ -222,6 +225,7 @@ Partial Module modXmlToTxt
 
                         If trasladoReader.Name = "cfdi:Retencion" Then
                             If trasladoReader.HasAttributes Then
+                                importeR = 0
                                 While (trasladoReader.MoveToNextAttribute)
 
                                     If trasladoReader.Name = "impuesto" Then
@@ -234,13 +238,13 @@ Partial Module modXmlToTxt
                                 End While
 
                                 If impuestoR = "IVA" Then
-                                    arrayDatos(15) = importeR
+                                    arrayDatos(15) = CDec(arrayDatos(15)) + CDec(importeR)
                                     CuentaIvaRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIvaRetencion").ToString()
                                 ElseIf impuestoR = "ISR" Then
-                                    arrayDatos(16) = importeR
+                                    arrayDatos(16) = CDec(arrayDatos(16)) + CDec(importeR)
                                     CuentaIsrRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIsrRetencion").ToString()
                                 ElseIf impuestoR = "IEPS" Then
-                                    arrayDatos(17) = importeR
+                                    arrayDatos(17) = CDec(arrayDatos(17)) + CDec(importeR)
                                     cuentaIepsRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIepsRetencion").ToString()
                                 End If
                             End If
@@ -258,6 +262,7 @@ Partial Module modXmlToTxt
 
                 End Select
             Loop
+            trasladoReader.Close()
             '18 Naturaleza
             Try
                 arrayDatos(18) = historialDoc("cfdi:Comprobante").Attributes("tipoDeComprobante").Value
@@ -365,8 +370,9 @@ Partial Module modXmlToTxt
                 Select Case trasladoReader.NodeType
                     Case XmlNodeType.Element
 
-                        If trasladoReader.Name = "cfdi:Traslado" Then
+                        If trasladoReader.Name = "cfdi:Traslado" AndAlso trasladoReader.Depth = 3 Then
                             If trasladoReader.HasAttributes Then
+                                importeR = 0
                                 While (trasladoReader.MoveToNextAttribute)
 
                                     If trasladoReader.Name = "Impuesto" Then
@@ -379,13 +385,13 @@ Partial Module modXmlToTxt
                                 End While
 
                                 If impuestoR = "002" Then
-                                    arrayDatos(12) = importeR
+                                    arrayDatos(12) = CDec(arrayDatos(12)) + CDec(importeR)
                                     cuentaIva = System.Configuration.ConfigurationManager.AppSettings("cuentaIva").ToString()
                                 ElseIf impuestoR = "001" Then
-                                    arrayDatos(13) = importeR
+                                    arrayDatos(13) = CDec(arrayDatos(13)) + CDec(importeR)
                                     cuentaIsr = System.Configuration.ConfigurationManager.AppSettings("cuentaIsr").ToString()
                                 ElseIf impuestoR = "003" Then
-                                    arrayDatos(14) = importeR
+                                    arrayDatos(14) = CDec(arrayDatos(14)) + CDec(importeR)
                                     cuentaIeps = System.Configuration.ConfigurationManager.AppSettings("cuentaIeps").ToString()
                                 End If
 
@@ -401,6 +407,7 @@ Partial Module modXmlToTxt
                         Exit Select
                 End Select
             Loop
+            trasladoReader.Close()
             '15 16 17 Retenciones
             trasladoReader = New XmlTextReader(ruta)
             trasladoReader.XmlResolver = Nothing
@@ -410,8 +417,9 @@ Partial Module modXmlToTxt
 
                     Case XmlNodeType.Element
 
-                        If trasladoReader.Name = "cfdi:Retencion" Then
+                        If trasladoReader.Name = "cfdi:Retencion" AndAlso trasladoReader.Depth = 3 Then
                             If trasladoReader.HasAttributes Then
+                                importeR = 0
                                 While (trasladoReader.MoveToNextAttribute)
 
                                     If trasladoReader.Name = "Impuesto" Then
@@ -424,13 +432,13 @@ Partial Module modXmlToTxt
                                 End While
 
                                 If impuestoR = "002" Then
-                                    arrayDatos(15) = importeR
+                                    arrayDatos(15) = CDec(arrayDatos(15)) + CDec(importeR)
                                     CuentaIvaRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIvaRetencion").ToString()
                                 ElseIf impuestoR = "001" Then
-                                    arrayDatos(16) = importeR
+                                    arrayDatos(16) = CDec(arrayDatos(16)) + CDec(importeR)
                                     CuentaIsrRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIsrRetencion").ToString()
                                 ElseIf impuestoR = "003" Then
-                                    arrayDatos(17) = importeR
+                                    arrayDatos(17) = CDec(arrayDatos(17)) + CDec(importeR)
                                     cuentaIepsRetencion = System.Configuration.ConfigurationManager.AppSettings("cuentaIepsRetencion").ToString()
                                 End If
                             End If
@@ -448,6 +456,7 @@ Partial Module modXmlToTxt
 
                 End Select
             Loop
+            trasladoReader.Close()
             '18 Naturaleza
             Try
                 arrayDatos(18) = historialDoc("cfdi:Comprobante").Attributes("TipoDeComprobante").Value
@@ -468,6 +477,9 @@ Partial Module modXmlToTxt
             ElseIf cboOpcion = "Receptor" Then
                 arrayDatos(20) = strRcf
             End If
+        Else
+            MsgBox("Version de XML no soportada, seleccione otro Archivo", MsgBoxStyle.Exclamation, "Aviso")
+            Exit Sub
         End If
 
         historialDoc = Nothing
@@ -985,6 +997,7 @@ Partial Module modXmlToTxt
             HojaTrabajo.Columns.AutoFit()
 
             ExcelApp.Application.Visible = True
+            MsgBox("Se Genero el Documento de Excel Correctamente, Guarde el archivo antes de Cerrar", MsgBoxStyle.Information, "Excel")
             HojaTrabajo = Nothing
             libroTrabajo = Nothing
             ExcelApp = Nothing
@@ -993,8 +1006,6 @@ Partial Module modXmlToTxt
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error al exportar a Excel")
             GridAExcel = False
             Exit Function
-        Finally
-            MsgBox("Se Genero el Documento de Excel Correctamente, Guarde el archivo antes de Cerrar", MsgBoxStyle.Information, "Excel")
         End Try
 
         Return True
@@ -1098,7 +1109,7 @@ Partial Module modXmlToTxt
             writer.Close()
 
         Catch ex As Exception
-
+            MsgBox("Error:" + ex.Message, MsgBoxStyle.Information, "Error")
         End Try
     End Sub
 

@@ -19,11 +19,14 @@ Public Class ReglasTests
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi)
         Assert.Equal({"XML sin Timbrar, seleccione otro Archivo"}, AbrirXml(mdi, "sintimbre.xml"))
         Assert.Equal(0, ventana.dgvXml.RowCount)
-        AbrirXml(mdi, "coi.txt")
-        Assert.Equal(0, ventana.dgvXml.RowCount)
+        Clic(mdi.btnAbrirXml, """" & Path.Combine(Datos, "cfdi32.xml") & """ """ & Path.Combine(Datos, "coi.txt") & """")
+        Assert.Equal(1, ventana.dgvXml.RowCount)
         Dim errores As String() = File.ReadAllLines(Path.Combine(Carpeta, "TALVEBEX_Tools", "Xml To Txt", "error.txt"))
         Assert.Equal({Format(Today, "dd-MM-yyyy"), "coi"}, errores.Take(2))
         Assert.StartsWith("Error:", errores(2))
+        File.WriteAllText(Path.Combine(Carpeta, "cfdi40.xml"), File.ReadAllText(Path.Combine(Datos, "cfdi33.xml")).Replace("Version=""3.3""", "Version=""4.0"""))
+        Assert.Equal({"Version de XML no soportada, seleccione otro Archivo"}, Clic(mdi.btnAbrirXml, Path.Combine(Carpeta, "cfdi40.xml")))
+        Assert.Equal(1, ventana.dgvXml.RowCount)
     End Sub
 
     <Fact>
@@ -46,13 +49,14 @@ Public Class ReglasTests
         Dim logo As String = Carpeta & "\TALVEBEX_Tools\Xml To Txt\Logos\talvebexCfdi.jpg"
         Ajustar("rutalogo", logo)
         File.Copy(Path.Combine(Datos, "sintimbre.xml"), Path.Combine(Carpeta, "sintimbre.xml"))
-        File.WriteAllText(Path.Combine(Carpeta, "cfdi32.xml"), File.ReadAllText(Path.Combine(Datos, "cfdi32.xml")).Replace("subTotal=", "descuento=""200.00"" subTotal="))
+        File.WriteAllText(Path.Combine(Carpeta, "cfdi32.xml"), File.ReadAllText(Path.Combine(Datos, "cfdi32.xml")).Replace("subTotal=", "descuento=""200.00"" subTotal=").Replace("Servicio de consultoria", New String("A"c, 68) & "BB"))
         Dim mensajes As List(Of String) = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, Path.Combine(Carpeta, "cfdi32.xml"), DialogResult.No)
         Assert.Equal("Se generaron 1 PDFs correctamente en la ruta: " & Carpeta, mensajes.Last())
         Dim texto As String = TextoPdf(Path.Combine(Carpeta, "cfdi32.pdf"))
         Assert.Contains("Ver. del comprobante: 3.2", texto)
         Assert.Contains("(MIL CIENTO SESENTA PESOS 00/100 M.N.)", texto)
         Assert.Contains("(IVA 20%)", texto)
+        Assert.Matches("1 0 0 1 130 540 Tm\s*\(A{68}\)Tj\s*1 0 0 1 130 530 Tm\s*\(BB\)Tj", texto)
         Assert.Contains("0.49804 0 0 rg", texto)
         Assert.Matches(" Do\b", texto)
         mensajes = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, Path.Combine(Carpeta, "sintimbre.xml"), DialogResult.No)
@@ -184,6 +188,9 @@ Public Class ReglasTests
         ventana.cboTipoPoliza.SelectedIndex = 0
         Assert.Equal("Cuenta Banco (Cargo)", rejilla.Columns(11).HeaderText)
         AbrirXml(mdi, "cfdi32.xml")
+        ventana.cboTipoPoliza.SelectedIndex = 1
+        Assert.Equal("Cuenta Banco (Abono)", rejilla.Columns(11).HeaderText)
+        Assert.Equal({2, "AAA010101AAA"}, {rejilla.Rows(0).Cells(1).Value, rejilla.Rows(0).Cells(3).Value})
         ventana.cboTipoPoliza.SelectedIndex = 2
         Assert.Equal(32, rejilla.ColumnCount)
         Assert.Equal(3, rejilla.Rows(0).Cells(1).Value)
@@ -196,6 +203,14 @@ Public Class ReglasTests
         rejilla.Rows(0).Cells(3).Selected = True
         Evento(rejilla, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
         Assert.Equal({"x1", "x2", "y1"}, {rejilla.Rows(0).Cells(3).Value, rejilla.Rows(0).Cells(4).Value, rejilla.Rows(1).Cells(3).Value})
+        Clipboard.SetText("z1" & vbTab & "z2" & vbCrLf & "w1")
+        rejilla.Rows(1).Cells(3).Selected = True
+        Evento(rejilla, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
+        Assert.Equal({"z1", "z2", "w1"}, {rejilla.Rows(0).Cells(3).Value, rejilla.Rows(0).Cells(4).Value, rejilla.Rows(1).Cells(3).Value})
+        Assert.Equal(2, rejilla.RowCount)
+        Clipboard.SetImage(New Bitmap(2, 2))
+        Evento(rejilla, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
+        Assert.Equal("z1", rejilla.Rows(0).Cells(3).Value)
         Evento(rejilla, "OnKeyDown", New KeyEventArgs(Keys.Delete))
         Assert.Null(rejilla.Rows(0).Cells(3).Value)
         Dim tecla As New KeyPressEventArgs("a"c)

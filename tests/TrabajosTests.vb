@@ -120,8 +120,15 @@ Public Class TrabajosTests
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         AbrirVentana(mdi)
         AbrirXml(mdi, "cfdi32.xml", "cfdi33.xml")
+        Dim enCurso As New Threading.ManualResetEvent(False)
+        AddHandler mdi.bgWorkExcel.DoWork, Sub() enCurso.WaitOne()
         Using New Dialogos()
             mdi.btnGenerarXls.PerformClick()
+            Try
+                mdi.btnGenerarXls.PerformClick()
+            Finally
+                enCurso.Set()
+            End Try
             Dim limite As Date = Now.AddSeconds(20)
             While mdi.bgWorkExcel.IsBusy AndAlso Now < limite
                 Application.DoEvents()
@@ -169,15 +176,23 @@ Public Class TrabajosTests
         Dim xml As String = Path.Combine(Carpeta, "cfdi33.xml")
         File.Copy(Path.Combine(Datos, "cfdi33.xml"), xml)
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
+        Using codigo As New Bitmap(2, 2)
+            codigo.Save(Path.Combine(Carpeta, "codigo.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
         Dim mensajes As List(Of String) = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, xml, DialogResult.No)
         Assert.Equal("Se generaron 1 PDFs correctamente en la ruta: " & Carpeta, mensajes.Last())
         Dim texto As String = TextoPdf(Path.Combine(Carpeta, "cfdi33.pdf"))
+        Assert.Contains("92 0 0 92 195 583 cm", texto)
         Assert.Contains("(DOS MIL SESENTA Y SIETE PESOS 00/100 M.N.)", texto)
         Assert.Contains("(RFC EMISOR: CCC010101CCC)", texto)
         Assert.Contains("Ver. del comprobante: 3.3", texto)
         Assert.Contains("(IVA 16%)", texto)
         Assert.Contains("(ISR Ret 10%)", texto)
         Assert.Contains("(1.066666666-7777-8888-9999-0000000000002018-03-15T12:01:00SELLO3300001000000400000002)", texto)
+        File.WriteAllText(xml, File.ReadAllText(xml).Replace("SubTotal=""2000.00"" Descuento=""50.00"" Total=""2067.00"" TipoDeComprobante=""I""", "SubTotal=""0"" Total=""0"" TipoDeComprobante=""P"""))
+        mensajes = Clic(mdi.btnAbrirXmlPdf, DialogResult.OK, xml, DialogResult.No)
+        Assert.Equal("Se generaron 1 PDFs correctamente en la ruta: " & Carpeta, mensajes.Last())
+        Assert.Contains("(IVA 0%)", TextoPdf(Path.Combine(Carpeta, "cfdi33.pdf")))
     End Sub
 
     <Fact>
@@ -257,12 +272,22 @@ Public Class TrabajosTests
     Public Sub J14_Rejilla_ColoreaElBalanceDelRenglon()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi)
+        ' A header click on the empty grid; Mono raises no CellClick for headers, Windows does.
+        GetType(frmXmlToTxt).GetMethod("dgvXml_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ventana, {ventana.dgvXml, New DataGridViewCellEventArgs(3, -1)})
         AbrirXml(mdi, "cfdi32.xml")
         Evento(ventana.dgvXml, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
         Assert.Equal(Color.LimeGreen, ventana.txtTotal.BackColor)
         ventana.dgvXml.Rows(0).Cells(16).Value = "$150.00"
         Evento(ventana.dgvXml, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
         Assert.Equal(Color.Red, ventana.txtTotal.BackColor)
+        ventana.dgvXml.Rows(0).Cells(16).Value = "$160.00"
+        ventana.dgvXml.Rows(0).Cells(18).Value = "$0.00"
+        ventana.dgvXml.CurrentCell = ventana.dgvXml.Rows(0).Cells(18)
+        ventana.dgvXml.BeginEdit(True)
+        ventana.dgvXml.EditingControl.Text = ""
+        ventana.dgvXml.EndEdit()
+        Evento(ventana.dgvXml, "OnCellClick", New DataGridViewCellEventArgs(18, 0))
+        Assert.Equal(Color.LimeGreen, ventana.txtTotal.BackColor)
     End Sub
 
     <Fact>
