@@ -670,15 +670,12 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 12, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 32, 0)
-                            ' The percentage label divides the tax by SubTotal less the
-                            ' Descuento amount. For example, SubTotal 1000, Descuento 0 and IVA
-                            ' 160 give 160 × 100 / 1000 = 16, shown as "IVA 16%". A zero divisor
-                            ' (Descuento equal to SubTotal, or a payment receipt with SubTotal 0)
-                            ' shows 0%. Math.Round on Decimal rounds halves to even.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
+                            ' The percentage labels come from Porcentaje. For example, SubTotal
+                            ' 1000, Descuento 0 and IVA 160 are shown as "IVA 16%".
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Porcentaje(vIVA)) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Porcentaje(vIEPS)) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Porcentaje(vISRRetenido)) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -760,10 +757,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Porcentaje(vIVA)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Porcentaje(vIEPS)) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Porcentaje(vISRRetenido)) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -1350,12 +1347,11 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 32, 0)
                             ' Same percentage formula as the 3.2 branch. For example, SubTotal
-                            ' 2000, Descuento 0 and IVA 320 give "IVA 16%". A zero divisor raises
-                            ' DivideByZeroException and aborts the PDF.
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
+                            ' 2000, Descuento 0 and IVA 320 give "IVA 16%".
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Porcentaje(vIVA)) + "%", 460, Yaux - 42, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Porcentaje(vIEPS)) + "%", 460, Yaux - 52, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 62, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 72, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Porcentaje(vISRRetenido)) + "%", 460, Yaux - 72, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 82, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -1429,10 +1425,10 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 22, 0)
                             Caja_pdf.ShowTextAligned(2, "Descuento:", 460, Yaux - 32, 0)
                             Caja_pdf.ShowTextAligned(2, "Subtotal:", 460, Yaux - 42, 0)
-                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIVA * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 52, 0)
-                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vIEPS * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 62, 0)
+                            Caja_pdf.ShowTextAligned(2, "IVA " + CStr(Porcentaje(vIVA)) + "%", 460, Yaux - 52, 0)
+                            Caja_pdf.ShowTextAligned(2, "IEPS " + CStr(Porcentaje(vIEPS)) + "%", 460, Yaux - 62, 0)
                             Caja_pdf.ShowTextAligned(2, "IVA Ret ", 460, Yaux - 72, 0)
-                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(If(vSubTotal = vDescuento, 0, Math.Round(vISRRetenido * 100 / (vSubTotal - vDescuento), 2))) + "%", 460, Yaux - 82, 0)
+                            Caja_pdf.ShowTextAligned(2, "ISR Ret " + CStr(Porcentaje(vISRRetenido)) + "%", 460, Yaux - 82, 0)
                             Caja_pdf.ShowTextAligned(2, "Total (MXN):", 460, Yaux - 92, 0)
                             Caja_pdf.SetColorFill(vColor)
                             Caja_pdf.SetFontAndSize(Fuente, 7)
@@ -1622,6 +1618,16 @@ Module modXmlToPdf
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' The tax as a percentage of SubTotal less the Descuento amount, rounded to 2 places (halves to
+    ''' even on Decimal). A zero divisor (Descuento equal to SubTotal, or a payment receipt with
+    ''' SubTotal 0) gives 0.
+    ''' </summary>
+    Private Function Porcentaje(ByVal importe As Decimal) As Decimal
+        If vSubTotal = vDescuento Then Return 0
+        Return Math.Round(importe * 100 / (vSubTotal - vDescuento), 2)
+    End Function
 
     ''' <summary>
     ''' The integer part is spelled in words. The cents are truncated, not rounded, to two digits.
