@@ -1,7 +1,7 @@
 Imports System.IO
 Public Class frmCargar
     Private Sub frmCargar_Load(sender As Object, e As EventArgs) Handles Me.Load
-        strRuta = Environment.ExpandEnvironmentVariables(query)
+        strRuta = Environment.ExpandEnvironmentVariables(unidadSistema)
 
         ' Each folder is created only when missing, so existing files survive a restart.
         If Directory.Exists(strRuta & "\TALVEBEX_Tools\Xml To Txt\") = False Then

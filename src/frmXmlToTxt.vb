@@ -267,7 +267,7 @@ Public Class frmXmlToTxt
         End If
         'Pegar  
         If e.KeyCode = Keys.V AndAlso e.Modifiers = Keys.Control Then
-            For Each DiCell As DataGridViewCell In dgvXml.SelectedCells
+            For Each celdaSeleccionada As DataGridViewCell In dgvXml.SelectedCells
                 Dim rowSplitter As Char() = New Char(0 To 1) {Microsoft.VisualBasic.ChrW(13), Microsoft.VisualBasic.ChrW(10)}
                 Dim columnSplitter As Char() = New Char(0) {Microsoft.VisualBasic.ChrW(9)}
                 'get the text from clipboard
@@ -278,8 +278,8 @@ Public Class frmXmlToTxt
                 'split it into lines
                 Dim rowsInClipboard As String() = stringInClipboard.Split(rowSplitter, StringSplitOptions.RemoveEmptyEntries)
                 'get the row and column of selected cell in grid
-                Dim r As Integer = DiCell.RowIndex
-                Dim c As Integer = DiCell.ColumnIndex
+                Dim r As Integer = celdaSeleccionada.RowIndex
+                Dim c As Integer = celdaSeleccionada.ColumnIndex
                 ' A single value goes into every selected cell; a block of values is pasted once, at
                 ' the top-left selected cell.
                 Dim bloque As Boolean = rowsInClipboard.Length > 1 OrElse stringInClipboard.Contains(vbTab)

@@ -213,7 +213,7 @@ Public Class mdiXmlToTxt
 
             SaveFileDialog1.InitialDirectory = strRuta + "\TALVEBEX_Tools\Xml To Txt\TXTs\"
             SaveFileDialog1.Filter = "Texto Delimitado por espacios (*.txt)|*.txt|CSV (Delimitado por comas)|*.csv"
-            SaveFileDialog1.FileName = Format(Date.Today, "ddMMyyyy") + "_" + strRcf + "_Poliza" + frmXmlToTxt.cboTipoPoliza.Text + frmXmlToTxt.txtNumPoliza.Text
+            SaveFileDialog1.FileName = Format(Date.Today, "ddMMyyyy") + "_" + strRfcEmisor + "_Poliza" + frmXmlToTxt.cboTipoPoliza.Text + frmXmlToTxt.txtNumPoliza.Text
             Dim result As DialogResult = SaveFileDialog1.ShowDialog()
             If DialogResult.OK = result Then
                 Dim rutaguarda As String = SaveFileDialog1.FileName
@@ -309,7 +309,7 @@ Public Class mdiXmlToTxt
 
     Private Sub btnAbrirXmlPdf_Click(sender As Object, e As EventArgs) Handles btnAbrirXmlPdf.Click
 
-        Dim contÀrchivos As Integer = 0
+        Dim contArchivos As Integer = 0
 
         'Manda un mensaje con instrucciones
         MsgBox("Bienvenido al Asistente de XML To PDF, Selecciona los archivos XML que deceas convertir a PDF", MsgBoxStyle.Information, "XML To PDF - Paso 1/3")
@@ -337,12 +337,12 @@ Public Class mdiXmlToTxt
                     pathArchivo = strArchivo
                     NombreXml = Path.GetFileNameWithoutExtension(strArchivo)
                     GeneraPDFTimbrado()
-                    contÀrchivos = contÀrchivos + 1
+                    contArchivos = contArchivos + 1
                 Catch ex As Exception
                     MsgBox("Error: " + ex.Message, MsgBoxStyle.Exclamation, "Error")
                 End Try
             Next
-            MsgBox("Se generaron " & contÀrchivos & " PDFs correctamente en la ruta: " & pathFolder, MsgBoxStyle.Information, "XML To PDF - Paso 3/3")
+            MsgBox("Se generaron " & contArchivos & " PDFs correctamente en la ruta: " & pathFolder, MsgBoxStyle.Information, "XML To PDF - Paso 3/3")
         End If
     End Sub
 

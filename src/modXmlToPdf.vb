@@ -10,7 +10,7 @@ Module modXmlToPdf
     ''' <summary>
     ''' pathFolder, NombreXml and pathArchivo must be set by the caller before GeneraPDFTimbrado.
     ''' strPlantilla and rutaLogo are overwritten from app settings on each run. version is also
-    ''' read by itsEvents while pages are closed.
+    ''' read by PieDePaginaCfdi while pages are closed.
     ''' </summary>
     Public pathFolder As String
     Public NombreXml As String
@@ -380,8 +380,8 @@ Module modXmlToPdf
                         salida_pdf = PdfWriter.GetInstance(mi_pdf, New System.IO.FileStream(pathFolder + "\" + NombreXml + ".pdf", System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None))
                         ' The page-event handler is attached before Open so that OnEndPage also
                         ' runs for the first page.
-                        Dim elementEvents As itsEvents = New itsEvents()
-                        salida_pdf.PageEvent = elementEvents
+                        Dim piePagina As PieDePaginaCfdi = New PieDePaginaCfdi()
+                        salida_pdf.PageEvent = piePagina
                         mi_pdf.Open()
                         Caja_pdf = salida_pdf.DirectContent
                         mi_pdf.NewPage()
@@ -1096,8 +1096,8 @@ Module modXmlToPdf
                         Dim FileStream As System.IO.FileStream = System.IO.File.Create(pathFolder + "\" + NombreXml + ".pdf")
                         FileStream.Close()
                         salida_pdf = PdfWriter.GetInstance(mi_pdf, New System.IO.FileStream(pathFolder + "\" + NombreXml + ".pdf", System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None))
-                        Dim elementEvents As itsEvents = New itsEvents()
-                        salida_pdf.PageEvent = elementEvents
+                        Dim piePagina As PieDePaginaCfdi = New PieDePaginaCfdi()
+                        salida_pdf.PageEvent = piePagina
                         mi_pdf.Open()
                         Caja_pdf = salida_pdf.DirectContent
                         mi_pdf.NewPage()
@@ -1768,7 +1768,7 @@ Module modXmlToPdf
         Return s
     End Function
     ' Declara el evento para imprimir la leyenda en el pie de página
-    Public Class itsEvents
+    Public Class PieDePaginaCfdi
         Inherits PdfPageEventHelper
         ''' <summary>
         ''' iText calls OnEndPage as each page is closed, whether by mi_pdf.NewPage or by

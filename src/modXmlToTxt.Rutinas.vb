@@ -28,7 +28,7 @@ Partial Module modXmlToTxt
         conceptos,
         count As Integer
     Public strRuta As String,
-        query As String = "%SystemDrive%",
+        unidadSistema As String = "%SystemDrive%",
         cuentaImporte,
         cuentaBanco,
         cuentaIva,
@@ -39,7 +39,7 @@ Partial Module modXmlToTxt
         cuentaIepsRetencion As String,
         DELIMITADOR As String = " ",
         ARCHIVO_CSV As String = ruta,
-        strRcf,
+        strRfcEmisor,
         strNombreEmisor,
         strRfcReceptor,
         strNombreReceptor,
@@ -74,45 +74,43 @@ Partial Module modXmlToTxt
         CuentaIsrRetencion = ""
         cuentaIepsRetencion = ""
         modXmlToPdf.version = ""
-        Dim historialDoc As XmlDocument = New XmlDocument
-        Dim historialEmisor As XmlNode
-        Dim historialComprobante As XmlNode
+        Dim xmlDoc As XmlDocument = New XmlDocument
         Dim trasladoReader As XmlTextReader = New XmlTextReader(ruta)
         trasladoReader.XmlResolver = Nothing
-        historialDoc.XmlResolver = Nothing
-        historialDoc.Load(ruta)
+        xmlDoc.XmlResolver = Nothing
+        xmlDoc.Load(ruta)
 
         Try
-            modXmlToPdf.version = historialDoc("cfdi:Comprobante").Attributes("version").Value
+            modXmlToPdf.version = xmlDoc("cfdi:Comprobante").Attributes("version").Value
         Catch ex As Exception
         End Try
         Try
-            modXmlToPdf.version = historialDoc("cfdi:Comprobante").Attributes("Version").Value
+            modXmlToPdf.version = xmlDoc("cfdi:Comprobante").Attributes("Version").Value
         Catch ex As Exception
         End Try
 
         If modXmlToPdf.version = "3.2" Then
-            strRcf = historialDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("rfc").Value
-            strNombreEmisor = historialDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("nombre").Value
-            strRfcReceptor = historialDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("rfc").Value
-            strNombreReceptor = historialDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("nombre").Value
+            strRfcEmisor = xmlDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("rfc").Value
+            strNombreEmisor = xmlDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("nombre").Value
+            strRfcReceptor = xmlDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("rfc").Value
+            strNombreReceptor = xmlDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("nombre").Value
             Try
-                strSerie = historialDoc("cfdi:Comprobante").Attributes("serie").Value
+                strSerie = xmlDoc("cfdi:Comprobante").Attributes("serie").Value
             Catch ex As Exception
                 strSerie = Nothing
             End Try
             Try
-                numCuenta = historialDoc("cfdi:Comprobante").Attributes("NumCtaPago").Value
+                numCuenta = xmlDoc("cfdi:Comprobante").Attributes("NumCtaPago").Value
             Catch ex As Exception
                 numCuenta = Nothing
             End Try
             Try
-                strFolio = historialDoc("cfdi:Comprobante").Attributes("folio").Value
+                strFolio = xmlDoc("cfdi:Comprobante").Attributes("folio").Value
             Catch ex As Exception
                 strFolio = Nothing
             End Try
             Try
-                metodoPago = historialDoc("cfdi:Comprobante").Attributes("metodoDePago").Value
+                metodoPago = xmlDoc("cfdi:Comprobante").Attributes("metodoDePago").Value
             Catch ex As Exception
                 metodoPago = Nothing
             End Try
@@ -120,7 +118,7 @@ Partial Module modXmlToTxt
             arrayDatos(0) = "P"
             '1 Fecha
             Try
-                arrayDatos(1) = historialDoc("cfdi:Comprobante").Attributes("fecha").Value
+                arrayDatos(1) = xmlDoc("cfdi:Comprobante").Attributes("fecha").Value
             Catch ex As Exception
                 arrayDatos(1) = Nothing
             End Try
@@ -135,7 +133,7 @@ Partial Module modXmlToTxt
             arrayDatos(5) = "0"
             '6 Descripcion
             Try
-                arrayDatos(6) = historialDoc("cfdi:Comprobante")("cfdi:Conceptos")("cfdi:Concepto").Attributes("descripcion").Value
+                arrayDatos(6) = xmlDoc("cfdi:Comprobante")("cfdi:Conceptos")("cfdi:Concepto").Attributes("descripcion").Value
             Catch ex As Exception
                 arrayDatos(6) = Nothing
             End Try
@@ -147,18 +145,18 @@ Partial Module modXmlToTxt
             arrayDatos(9) = frmXmlToTxt.cboPolizaAjuste.SelectedIndex
             '10 UUID
             Try
-                arrayDatos(10) = historialDoc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value
+                arrayDatos(10) = xmlDoc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value
             Catch ex As Exception
                 MsgBox("XML sin Timbrar, seleccione otro Archivo", MsgBoxStyle.Exclamation, "Aviso")
                 Exit Sub
             End Try
             Try
-                arrayDatos(21) = historialDoc("cfdi:Comprobante").Attributes("descuento").Value
+                arrayDatos(21) = xmlDoc("cfdi:Comprobante").Attributes("descuento").Value
             Catch ex As Exception
                 arrayDatos(21) = Nothing
             End Try
             Try
-                arrayDatos(11) = historialDoc("cfdi:Comprobante").Attributes("subTotal").Value - arrayDatos(21)
+                arrayDatos(11) = xmlDoc("cfdi:Comprobante").Attributes("subTotal").Value - arrayDatos(21)
             Catch ex As Exception
                 arrayDatos(11) = Nothing
             End Try
@@ -265,13 +263,13 @@ Partial Module modXmlToTxt
             trasladoReader.Close()
             '18 Naturaleza
             Try
-                arrayDatos(18) = historialDoc("cfdi:Comprobante").Attributes("tipoDeComprobante").Value
+                arrayDatos(18) = xmlDoc("cfdi:Comprobante").Attributes("tipoDeComprobante").Value
             Catch ex As Exception
                 arrayDatos(18) = Nothing
             End Try
             '19 Total
             Try
-                arrayDatos(19) = historialDoc("cfdi:Comprobante").Attributes("total").Value
+                arrayDatos(19) = xmlDoc("cfdi:Comprobante").Attributes("total").Value
             Catch ex As Exception
                 arrayDatos(19) = Nothing
             End Try
@@ -281,31 +279,31 @@ Partial Module modXmlToTxt
             If cboOpcion = "Emisor" Then
                 arrayDatos(20) = strRfcReceptor
             ElseIf cboOpcion = "Receptor" Then
-                arrayDatos(20) = strRcf
+                arrayDatos(20) = strRfcEmisor
             End If
 
         ElseIf modXmlToPdf.version = "3.3" Then
-            strRcf = historialDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("Rfc").Value
-            strNombreEmisor = historialDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("Nombre").Value
-            strRfcReceptor = historialDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("Rfc").Value
-            strNombreReceptor = historialDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("Nombre").Value
+            strRfcEmisor = xmlDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("Rfc").Value
+            strNombreEmisor = xmlDoc("cfdi:Comprobante")("cfdi:Emisor").Attributes("Nombre").Value
+            strRfcReceptor = xmlDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("Rfc").Value
+            strNombreReceptor = xmlDoc("cfdi:Comprobante")("cfdi:Receptor").Attributes("Nombre").Value
             Try
-                strSerie = historialDoc("cfdi:Comprobante").Attributes("Serie").Value
+                strSerie = xmlDoc("cfdi:Comprobante").Attributes("Serie").Value
             Catch ex As Exception
                 strSerie = Nothing
             End Try
             Try
-                numCuenta = historialDoc("cfdi:Comprobante").Attributes("NumCtaPago").Value
+                numCuenta = xmlDoc("cfdi:Comprobante").Attributes("NumCtaPago").Value
             Catch ex As Exception
                 numCuenta = Nothing
             End Try
             Try
-                strFolio = historialDoc("cfdi:Comprobante").Attributes("Folio").Value
+                strFolio = xmlDoc("cfdi:Comprobante").Attributes("Folio").Value
             Catch ex As Exception
                 strFolio = Nothing
             End Try
             Try
-                metodoPago = historialDoc("cfdi:Comprobante").Attributes("FormaPago").Value
+                metodoPago = xmlDoc("cfdi:Comprobante").Attributes("FormaPago").Value
             Catch ex As Exception
                 metodoPago = Nothing
             End Try
@@ -313,7 +311,7 @@ Partial Module modXmlToTxt
             arrayDatos(0) = "P"
             '1 Fecha
             Try
-                arrayDatos(1) = historialDoc("cfdi:Comprobante").Attributes("Fecha").Value
+                arrayDatos(1) = xmlDoc("cfdi:Comprobante").Attributes("Fecha").Value
             Catch ex As Exception
                 arrayDatos(1) = Nothing
             End Try
@@ -328,7 +326,7 @@ Partial Module modXmlToTxt
             arrayDatos(5) = "0"
             '6 Descripcion
             Try
-                arrayDatos(6) = historialDoc("cfdi:Comprobante")("cfdi:Conceptos")("cfdi:Concepto").Attributes("Descripcion").Value
+                arrayDatos(6) = xmlDoc("cfdi:Comprobante")("cfdi:Conceptos")("cfdi:Concepto").Attributes("Descripcion").Value
             Catch ex As Exception
                 arrayDatos(6) = Nothing
             End Try
@@ -340,19 +338,19 @@ Partial Module modXmlToTxt
             arrayDatos(9) = frmXmlToTxt.cboPolizaAjuste.SelectedIndex
             '10 UUID
             Try
-                arrayDatos(10) = historialDoc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value
+                arrayDatos(10) = xmlDoc("cfdi:Comprobante")("cfdi:Complemento")("tfd:TimbreFiscalDigital").Attributes("UUID").Value
             Catch ex As Exception
                 MsgBox("XML sin Timbrar, seleccione otro Archivo", MsgBoxStyle.Exclamation, "Aviso")
                 Exit Sub
             End Try
             Try
-                arrayDatos(21) = historialDoc("cfdi:Comprobante").Attributes("Descuento").Value
+                arrayDatos(21) = xmlDoc("cfdi:Comprobante").Attributes("Descuento").Value
             Catch ex As Exception
                 arrayDatos(21) = Nothing
             End Try
 
             Try
-                arrayDatos(11) = historialDoc("cfdi:Comprobante").Attributes("SubTotal").Value - arrayDatos(21)
+                arrayDatos(11) = xmlDoc("cfdi:Comprobante").Attributes("SubTotal").Value - arrayDatos(21)
             Catch ex As Exception
                 arrayDatos(11) = Nothing
             End Try
@@ -459,13 +457,13 @@ Partial Module modXmlToTxt
             trasladoReader.Close()
             '18 Naturaleza
             Try
-                arrayDatos(18) = historialDoc("cfdi:Comprobante").Attributes("TipoDeComprobante").Value
+                arrayDatos(18) = xmlDoc("cfdi:Comprobante").Attributes("TipoDeComprobante").Value
             Catch ex As Exception
                 arrayDatos(18) = Nothing
             End Try
             '19 Total
             Try
-                arrayDatos(19) = historialDoc("cfdi:Comprobante").Attributes("Total").Value
+                arrayDatos(19) = xmlDoc("cfdi:Comprobante").Attributes("Total").Value
             Catch ex As Exception
                 arrayDatos(19) = Nothing
             End Try
@@ -475,20 +473,18 @@ Partial Module modXmlToTxt
             If cboOpcion = "Emisor" Then
                 arrayDatos(20) = strRfcReceptor
             ElseIf cboOpcion = "Receptor" Then
-                arrayDatos(20) = strRcf
+                arrayDatos(20) = strRfcEmisor
             End If
         Else
             MsgBox("Version de XML no soportada, seleccione otro Archivo", MsgBoxStyle.Exclamation, "Aviso")
             Exit Sub
         End If
 
-        historialDoc = Nothing
-        historialComprobante = Nothing
+        xmlDoc = Nothing
         trasladoReader = Nothing
-        historialEmisor = Nothing
 
         'Asignamos los datos al DataGridView
-        frmXmlToTxt.dgvXml.Rows.Add(arrayDatos(1), arrayDatos(2), arrayDatos(3), strRcf, strNombreEmisor, strRfcReceptor, strNombreReceptor, arrayDatos(10), strSerie, strFolio, arrayDatos(6), cuentaBanco, CType(arrayDatos(19), Decimal).ToString("C"), cuentaImporte, CType(arrayDatos(11), Decimal).ToString("C"), cuentaIva, CType(arrayDatos(12), Decimal).ToString("C"), cuentaIsr, CType(arrayDatos(13), Decimal).ToString("C"), cuentaIeps, CType(arrayDatos(14), Decimal).ToString("C"), CuentaIvaRetencion, CType(arrayDatos(15), Decimal).ToString("C"), CuentaIsrRetencion, CType(arrayDatos(16), Decimal).ToString("C"), cuentaIepsRetencion, CType(arrayDatos(17), Decimal).ToString("C"), arrayDatos(18), arrayDatos(20), frmXmlToTxt.cboTipoDoc.Text, numCuenta, metodoPago)
+        frmXmlToTxt.dgvXml.Rows.Add(arrayDatos(1), arrayDatos(2), arrayDatos(3), strRfcEmisor, strNombreEmisor, strRfcReceptor, strNombreReceptor, arrayDatos(10), strSerie, strFolio, arrayDatos(6), cuentaBanco, CType(arrayDatos(19), Decimal).ToString("C"), cuentaImporte, CType(arrayDatos(11), Decimal).ToString("C"), cuentaIva, CType(arrayDatos(12), Decimal).ToString("C"), cuentaIsr, CType(arrayDatos(13), Decimal).ToString("C"), cuentaIeps, CType(arrayDatos(14), Decimal).ToString("C"), CuentaIvaRetencion, CType(arrayDatos(15), Decimal).ToString("C"), CuentaIsrRetencion, CType(arrayDatos(16), Decimal).ToString("C"), cuentaIepsRetencion, CType(arrayDatos(17), Decimal).ToString("C"), arrayDatos(18), arrayDatos(20), frmXmlToTxt.cboTipoDoc.Text, numCuenta, metodoPago)
 
         For Each row As DataGridViewRow In frmXmlToTxt.dgvXml.Rows
             For i = 0 To row.Cells.Count - 1
@@ -1087,12 +1083,12 @@ Partial Module modXmlToTxt
     End Sub
 
     Public Sub generarBorrador()
-        Dim archivoBorrado As String = Format(Today(), "ddMMyyyy") & "_Borrador_Poliza" & frmXmlToTxt.cboTipoPoliza.Text & frmXmlToTxt.txtNumPoliza.Text & ".txt"
+        Dim archivoBorrador As String = Format(Today(), "ddMMyyyy") & "_Borrador_Poliza" & frmXmlToTxt.cboTipoPoliza.Text & frmXmlToTxt.txtNumPoliza.Text & ".txt"
         Directorio_Guardado = strRuta.Trim() & "\TALVEBEX_Tools\Xml To Txt\Borradores\"
 
         Dim Rutadestino As String
         Dim linea As String = Nothing
-        Rutadestino = Directorio_Guardado & archivoBorrado
+        Rutadestino = Directorio_Guardado & archivoBorrador
         Try
             ' Borra el archivo, si existe
             If File.Exists(Rutadestino) Then
@@ -1258,8 +1254,8 @@ Partial Module modXmlToTxt
         'Creando y abriendo el documento.
         Try
             pw = PdfWriter.GetInstance(documento, New FileStream(strRutaPdf, FileMode.Create, FileAccess.Write, FileShare.None))
-            Dim Event_Example As New itsEvents
-            pw.PageEvent = Event_Example
+            Dim encabezado As New EncabezadoReporte
+            pw.PageEvent = encabezado
             documento.Open()
 
             Dim memoryStreamImagen As New MemoryStream
@@ -1457,7 +1453,7 @@ Partial Module modXmlToTxt
                 '9 Ajuste
                 arrayDatos(9) = frmXmlToTxt.cboPolizaAjuste.SelectedIndex
 
-                frmXmlToTxt.dgvXml.Rows.Add(arrayDatos(1), arrayDatos(2), arrayDatos(3), strRcf, strNombreEmisor, strRfcReceptor, strNombreReceptor, arrayDatos(10), strSerie, strFolio, arrayDatos(6), cuentaBanco, arrayDatos(19), cuentaImporte, arrayDatos(11), cuentaIva, arrayDatos(12), cuentaIsr, arrayDatos(13), cuentaIeps, arrayDatos(14), CuentaIvaRetencion, arrayDatos(15), CuentaIsrRetencion, arrayDatos(16), cuentaIepsRetencion, arrayDatos(17), arrayDatos(18), arrayDatos(20), frmXmlToTxt.cboTipoDoc.Text, numCuenta, metodoPago)
+                frmXmlToTxt.dgvXml.Rows.Add(arrayDatos(1), arrayDatos(2), arrayDatos(3), strRfcEmisor, strNombreEmisor, strRfcReceptor, strNombreReceptor, arrayDatos(10), strSerie, strFolio, arrayDatos(6), cuentaBanco, arrayDatos(19), cuentaImporte, arrayDatos(11), cuentaIva, arrayDatos(12), cuentaIsr, arrayDatos(13), cuentaIeps, arrayDatos(14), CuentaIvaRetencion, arrayDatos(15), CuentaIsrRetencion, arrayDatos(16), cuentaIepsRetencion, arrayDatos(17), arrayDatos(18), arrayDatos(20), frmXmlToTxt.cboTipoDoc.Text, numCuenta, metodoPago)
                 '_______________________________________________________________________________________________________________________________________
                 'reiniciando array
                 Erase arrayDatos     'reiniciamos el array con cada vuelta
@@ -1474,7 +1470,7 @@ Partial Module modXmlToTxt
                 strNombreEmisor = ""
                 strNombreReceptor = ""
                 strRfcReceptor = ""
-                strRcf = ""
+                strRfcEmisor = ""
                 strSerie = ""
                 strFolio = ""
                 numCuenta = ""
@@ -1526,7 +1522,7 @@ Partial Module modXmlToTxt
         ConfigurationManager.RefreshSection("appSettings")
     End Sub
 
-    Public Class itsEvents
+    Public Class EncabezadoReporte
         Inherits iTextSharp.text.pdf.PdfPageEventHelper
         Public Overrides Sub OnStartPage(ByVal writer As iTextSharp.text.pdf.PdfWriter, ByVal document As iTextSharp.text.Document)
             Dim cb As iTextSharp.text.pdf.PdfContentByte
