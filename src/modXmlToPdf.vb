@@ -295,8 +295,6 @@ Module modXmlToPdf
 
                         End Try
                         vImpuesto = ""
-                        vImporte = ""
-                        vImpuesto = ""
                         vImporte = 0
                         vIVA = 0.00
                         vIEPS = 0.00
@@ -535,9 +533,8 @@ Module modXmlToPdf
                         Caja_pdf.ShowTextAligned(0, "Conceptos", 130, 562, 0)
                         Caja_pdf.ShowTextAligned(0, "P. Unitario", 455, 562, 0)
                         Caja_pdf.ShowTextAligned(0, "Total", 530, 562, 0)
-                        ' The string converts to the Integer 540, the first item row, 22 points
-                        ' below the header text.
-                        Yaux = "540"
+                        ' The first item row, 22 points below the header text.
+                        Yaux = 540
                         Fuente = FontFactory.GetFont("Courier", 12, 0).BaseFont
                         Caja_pdf.SetFontAndSize(Fuente, 7)
                         ' Recupera los conceptos.
@@ -698,7 +695,7 @@ Module modXmlToPdf
                             Try
                                 ' Shows only the first six characters of NumCtaPago. A missing
                                 ' attribute omits the line.
-                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, "1", "6"), 300, Yfact - 50, 0)
+                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, 1, 6), 300, Yfact - 50, 0)
                             Catch ex As Exception
                             End Try
                             Caja_pdf.SetColorFill(vColor)
@@ -779,7 +776,7 @@ Module modXmlToPdf
                             Caja_pdf.ShowTextAligned(0, "METODO DE PAGO: " + doc("cfdi:Comprobante").Attributes("metodoDePago").Value, 50, Yfact - 45, 0)
                             Try
 
-                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, "1", "6"), 300, Yfact - 45, 0)
+                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, 1, 6), 300, Yfact - 45, 0)
                             Catch ex As Exception
 
                             End Try
@@ -1018,8 +1015,6 @@ Module modXmlToPdf
 
                         End Try
                         vImpuesto_33 = ""
-                        vImporte_33 = ""
-                        vImpuesto_33 = ""
                         vImporte_33 = 0
                         vIVA = 0.00
                         vIEPS = 0.00
@@ -1233,7 +1228,7 @@ Module modXmlToPdf
                         Caja_pdf.ShowTextAligned(0, "Conceptos", 130, 562, 0)
                         Caja_pdf.ShowTextAligned(0, "P. Unitario", 455, 562, 0)
                         Caja_pdf.ShowTextAligned(0, "Total", 530, 562, 0)
-                        Yaux = "540"
+                        Yaux = 540
                         Fuente = FontFactory.GetFont("Courier", 12, 0).BaseFont
                         Caja_pdf.SetFontAndSize(Fuente, 7)
                         ' Recupera los conceptos. 3.3
@@ -1374,7 +1369,7 @@ Module modXmlToPdf
                             Catch ex As Exception
                             End Try
                             Try
-                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, "1", "6"), 300, Yfact - 50, 0)
+                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, 1, 6), 300, Yfact - 50, 0)
                             Catch ex As Exception
                             End Try
                             Caja_pdf.SetColorFill(vColor)
@@ -1453,7 +1448,7 @@ Module modXmlToPdf
                             End Try
                             Try
 
-                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, "1", "6"), 300, Yfact - 45, 0)
+                                Caja_pdf.ShowTextAligned(0, "No. Cuenta: " + Mid(doc("cfdi:Comprobante").Attributes("NumCtaPago").Value, 1, 6), 300, Yfact - 45, 0)
                             Catch ex As Exception
 
                             End Try

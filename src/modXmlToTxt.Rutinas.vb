@@ -165,7 +165,6 @@ Partial Module modXmlToTxt
             Dim impuestoR As String = ""
             Dim importeR As String = ""
 
-            impuestoR = ""
             importeR = 0
 
             Do While trasladoReader.Read
@@ -359,7 +358,6 @@ Partial Module modXmlToTxt
             Dim impuestoR As String = ""
             Dim importeR As String = ""
 
-            impuestoR = ""
             importeR = 0
 
             Do While trasladoReader.Read
@@ -519,18 +517,18 @@ Partial Module modXmlToTxt
                 For Each row As DataGridViewRow In frmXmlToTxt.dgvXml.Rows
                     noPoliza = row.Cells(2).Value.ToString
                     If noPoliza <> noPolizaPasada Then
-                        linea = CreaHeader(row.Cells(0).Value.ToString, row.Cells(1).Value.ToString, row.Cells(2).Value, "1", "0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "1", arrayDatos(8), arrayDatos(9), "")
+                        linea = CreaHeader(row.Cells(0).Value.ToString, row.Cells(1).Value.ToString, row.Cells(2).Value, "1", 0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "1", arrayDatos(8), arrayDatos(9), "")
                         With writer
-                            .WriteLine(linea.ToString)
+                            .WriteLine(linea)
                         End With
                         noPolizaPasada = noPoliza
                     End If
                     If row.Cells(1).Value = "1" Then
                         If Convert.ToString(row.Cells(22).Value) <> "" Then
                             If Convert.ToString(row.Cells(21).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(21).Value.ToString, 0, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(21).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IVA Retenido", vbExclamation, "Aviso")
@@ -539,9 +537,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(24).Value) <> "" Then
                             If Convert.ToString(row.Cells(23).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(23).Value.ToString, 0, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(23).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de ISR Retenido", vbExclamation, "Aviso")
@@ -550,9 +548,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(26).Value) <> "" Then
                             If Convert.ToString(row.Cells(25).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(25).Value.ToString, 0, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(25).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IEPS Retenido", vbExclamation, "Aviso")
@@ -561,9 +559,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(12).Value) <> "" Then
                             If Convert.ToString(row.Cells(11).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(11).Value.ToString, 0, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(11).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de Banco", vbExclamation, "Aviso")
@@ -572,9 +570,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(14).Value) <> "" Then
                             If Convert.ToString(row.Cells(13).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(13).Value.ToString, 1, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(13).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de Importe", vbExclamation, "Aviso")
@@ -583,9 +581,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(18).Value) <> "" Then
                             If Convert.ToString(row.Cells(17).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(17).Value.ToString, 1, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(17).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de ISR", vbExclamation, "Aviso")
@@ -594,9 +592,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(16).Value) <> "" Then
                             If Convert.ToString(row.Cells(15).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(15).Value.ToString, 1, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(15).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IVA", vbExclamation, "Aviso")
@@ -605,9 +603,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(20).Value) <> "" Then
                             If Convert.ToString(row.Cells(19).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(19).Value.ToString, 1, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(19).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IEPS", vbExclamation, "Aviso")
@@ -617,9 +615,9 @@ Partial Module modXmlToTxt
                     ElseIf row.Cells(1).Value = "2" Then
                         If Convert.ToString(row.Cells(14).Value) <> "" Then
                             If Convert.ToString(row.Cells(13).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(13).Value.ToString, 0, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(13).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de Importe", vbExclamation, "Aviso")
@@ -628,9 +626,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(18).Value) <> "" Then
                             If Convert.ToString(row.Cells(17).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(17).Value.ToString, 0, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(17).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de ISR", vbExclamation, "Aviso")
@@ -639,9 +637,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(16).Value) <> "" Then
                             If Convert.ToString(row.Cells(15).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(15).Value.ToString, 0, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(15).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IVA", vbExclamation, "Aviso")
@@ -650,9 +648,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(20).Value) <> "" Then
                             If Convert.ToString(row.Cells(19).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(19).Value.ToString, 0, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(19).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IEPS", vbExclamation, "Aviso")
@@ -661,9 +659,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(22).Value) <> "" Then
                             If Convert.ToString(row.Cells(21).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(21).Value.ToString, 1, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(21).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IVA Retenido", vbExclamation, "Aviso")
@@ -672,9 +670,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(24).Value) <> "" Then
                             If Convert.ToString(row.Cells(23).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(23).Value.ToString, 1, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(23).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de ISR Retenido", vbExclamation, "Aviso")
@@ -683,9 +681,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(26).Value) <> "" Then
                             If Convert.ToString(row.Cells(25).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(25).Value.ToString, 1, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(25).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de IEPS Retenido", vbExclamation, "Aviso")
@@ -694,9 +692,9 @@ Partial Module modXmlToTxt
                         End If
                         If Convert.ToString(row.Cells(12).Value) <> "" Then
                             If Convert.ToString(row.Cells(11).Value) <> "" Then
-                                linea = CreaMovtos(row.Cells(11).Value.ToString, 1, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                linea = CreaMovtos(row.Cells(11).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                 With writer
-                                    .WriteLine(linea.ToString)
+                                    .WriteLine(linea)
                                 End With
                             Else
                                 MsgBox("Agregar Numero de Cuenta de Banco", vbExclamation, "Aviso")
@@ -707,9 +705,9 @@ Partial Module modXmlToTxt
                         If row.Cells(29).Value = "Emisor" Then
                             If Convert.ToString(row.Cells(22).Value) <> "" Then
                                 If Convert.ToString(row.Cells(21).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(21).Value.ToString, 0, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(21).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IVA Retenido", vbExclamation, "Aviso")
@@ -718,9 +716,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(24).Value) <> "" Then
                                 If Convert.ToString(row.Cells(23).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(23).Value.ToString, 0, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(23).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de ISR Retenido", vbExclamation, "Aviso")
@@ -729,9 +727,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(26).Value) <> "" Then
                                 If Convert.ToString(row.Cells(25).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(25).Value.ToString, 0, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(25).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IEPS Retenido", vbExclamation, "Aviso")
@@ -740,9 +738,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(12).Value) <> "" Then
                                 If Convert.ToString(row.Cells(11).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(11).Value.ToString, 0, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(11).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de Banco", vbExclamation, "Aviso")
@@ -751,9 +749,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(14).Value) <> "" Then
                                 If Convert.ToString(row.Cells(13).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(13).Value.ToString, 1, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(13).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de Importe", vbExclamation, "Aviso")
@@ -762,9 +760,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(18).Value) <> "" Then
                                 If Convert.ToString(row.Cells(17).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(17).Value.ToString, 1, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(17).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de ISR", vbExclamation, "Aviso")
@@ -773,9 +771,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(16).Value) <> "" Then
                                 If Convert.ToString(row.Cells(15).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(15).Value.ToString, 1, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(15).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IVA", vbExclamation, "Aviso")
@@ -784,9 +782,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(20).Value) <> "" Then
                                 If Convert.ToString(row.Cells(19).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(19).Value.ToString, 1, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(19).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IEPS", vbExclamation, "Aviso")
@@ -796,9 +794,9 @@ Partial Module modXmlToTxt
                         ElseIf row.Cells(29).Value = "Receptor" Then
                             If Convert.ToString(row.Cells(14).Value) <> "" Then
                                 If Convert.ToString(row.Cells(13).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(13).Value.ToString, 0, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(13).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(14).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de Importe", vbExclamation, "Aviso")
@@ -807,9 +805,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(18).Value) <> "" Then
                                 If Convert.ToString(row.Cells(17).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(17).Value.ToString, 0, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(17).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(18).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de ISR", vbExclamation, "Aviso")
@@ -818,9 +816,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(16).Value) <> "" Then
                                 If Convert.ToString(row.Cells(15).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(15).Value.ToString, 0, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(15).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(16).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IVA", vbExclamation, "Aviso")
@@ -829,9 +827,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(20).Value) <> "" Then
                                 If Convert.ToString(row.Cells(19).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(19).Value.ToString, 0, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(19).Value.ToString, TMovto.Cargo, Convert.ToString(row.Cells(20).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IEPS", vbExclamation, "Aviso")
@@ -840,9 +838,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(22).Value) <> "" Then
                                 If Convert.ToString(row.Cells(21).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(21).Value.ToString, 1, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(21).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(22).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IVA Retenido", vbExclamation, "Aviso")
@@ -851,9 +849,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(24).Value) <> "" Then
                                 If Convert.ToString(row.Cells(23).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(23).Value.ToString, 1, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(23).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(24).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de ISR Retenido", vbExclamation, "Aviso")
@@ -862,9 +860,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(26).Value) <> "" Then
                                 If Convert.ToString(row.Cells(25).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(25).Value.ToString, 1, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(25).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(26).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de IEPS Retenido", vbExclamation, "Aviso")
@@ -873,9 +871,9 @@ Partial Module modXmlToTxt
                             End If
                             If Convert.ToString(row.Cells(12).Value) <> "" Then
                                 If Convert.ToString(row.Cells(11).Value) <> "" Then
-                                    linea = CreaMovtos(row.Cells(11).Value.ToString, 1, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), "0", "0.0", (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
+                                    linea = CreaMovtos(row.Cells(11).Value.ToString, TMovto.Abono, Convert.ToString(row.Cells(12).Value), Convert.ToString(row.Cells(28).Value), 0, 0.0, (row.Cells(9).Value) & " " & (row.Cells(10).Value), "", "")
                                     With writer
-                                        .WriteLine(linea.ToString)
+                                        .WriteLine(linea)
                                     End With
                                 Else
                                     MsgBox("Agregar Numero de Cuenta de Banco", vbExclamation, "Aviso")
@@ -896,7 +894,7 @@ Partial Module modXmlToTxt
             End If
             mdiXmlToTxt.btnGenerarTxt.Enabled = False
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
         End Try
 
@@ -977,7 +975,7 @@ Partial Module modXmlToTxt
             Dim NumFilas As Integer = ElGrid.RowCount
             'PARA ENCABEZADOS
             For j As Integer = 1 To NumColumnas
-                HojaTrabajo.Cells(1, j) = ElGrid.Columns(j - 1).Name.ToString()
+                HojaTrabajo.Cells(1, j) = ElGrid.Columns(j - 1).Name
             Next
 
             For i As Integer = 0 To NumFilas - 1
@@ -1096,7 +1094,7 @@ Partial Module modXmlToTxt
             End If
             Dim writer As New StreamWriter(Rutadestino)
             With frmXmlToTxt.dgvXml
-                For i = 0 To CInt(.RowCount - 1)
+                For i = 0 To .RowCount - 1
                     linea = .Rows(i).Cells(0).Value & ";" & .Rows(i).Cells(1).Value & ";" & .Rows(i).Cells(2).Value & ";" & .Rows(i).Cells(3).Value & ";" & .Rows(i).Cells(4).Value & ";" & .Rows(i).Cells(5).Value & ";" & .Rows(i).Cells(6).Value & ";" & .Rows(i).Cells(7).Value & ";" & .Rows(i).Cells(8).Value & ";" & .Rows(i).Cells(9).Value & ";" & .Rows(i).Cells(10).Value & ";" & .Rows(i).Cells(11).Value & ";" & .Rows(i).Cells(12).Value & ";" & .Rows(i).Cells(13).Value & ";" & .Rows(i).Cells(14).Value & ";" & .Rows(i).Cells(15).Value & ";" & .Rows(i).Cells(16).Value & ";" & .Rows(i).Cells(17).Value & ";" & .Rows(i).Cells(18).Value & ";" & .Rows(i).Cells(19).Value & ";" & .Rows(i).Cells(20).Value & ";" & .Rows(i).Cells(21).Value & ";" & .Rows(i).Cells(22).Value & ";" & .Rows(i).Cells(23).Value & ";" & .Rows(i).Cells(24).Value & ";" & .Rows(i).Cells(25).Value & ";" & .Rows(i).Cells(26).Value & ";" & .Rows(i).Cells(27).Value & ";" & .Rows(i).Cells(28).Value & ";" & .Rows(i).Cells(29).Value & ";" & .Rows(i).Cells(30).Value & ";" & .Rows(i).Cells(31).Value
                     writer.WriteLine(linea)
                 Next
@@ -1112,12 +1110,10 @@ Partial Module modXmlToTxt
     Public Sub abrirBorrador()
         frmXmlToTxt.dgvXml.Rows.Clear()
         Dim line As String
-        Dim fileContents As String
         Dim reader As New StreamReader(rutaBorrador)
         Do While reader.EndOfStream = False
             line = reader.ReadLine()
-            fileContents = line
-            Dim words As String() = fileContents.Split(DELIMITADOR)
+            Dim words As String() = line.Split(DELIMITADOR)
             frmXmlToTxt.dgvXml.Rows.Add(words)
         Loop
         reader.Close()
@@ -1270,8 +1266,6 @@ Partial Module modXmlToTxt
 
             'Declara las areas y serie donde se contendro el grafico
             Dim ChartArea1 As ChartArea = ChartRevenue.ChartAreas.Add("Reporte")
-            With ChartArea1
-            End With
 
             Dim Series1 As Series = ChartRevenue.Series.Add("Formas de Pago")
             With Series1
