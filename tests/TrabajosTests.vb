@@ -5,7 +5,7 @@ Public Class TrabajosTests
     Inherits Prueba
 
     <Fact>
-    Public Sub J01_Inicio_CreaCarpetasYPideRegistro()
+    Public Sub Inicio_CreaCarpetasYPideRegistro()
         Dim splash As frmCargar = Formas.frmCargar
         Using dialogos As New Dialogos()
             splash.Show()
@@ -31,7 +31,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J02_VentanaXmlToTxt_MuestraLaRejillaYHabilitaArchivo()
+    Public Sub VentanaXmlToTxt_MuestraLaRejillaYHabilitaArchivo()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         mdi.btnXmlToTxt.PerformClick()
         Dim ventana As frmXmlToTxt = Formas.frmXmlToTxt
@@ -43,7 +43,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J03_AbrirXml_DaUnRenglonPorXml()
+    Public Sub AbrirXml_DaUnRenglonPorXml()
         Ajustar("cuentaBanco", "102-01")
         Ajustar("cuentaIva", "208-01")
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
@@ -70,7 +70,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J04_AbrirPolizaCoi_DaUnRenglonPorPoliza()
+    Public Sub AbrirPolizaCoi_DaUnRenglonPorPoliza()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi, 1)
         Clic(mdi.btnAbrirPolizaCoi, Path.Combine(Datos, "coi.txt"))
@@ -90,7 +90,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J05_GenerarTxt_EscribePolizaYDescuentaFiles()
+    Public Sub GenerarTxt_EscribePolizaYDescuentaFiles()
         Dim correo As String = CorreoNuevo()
         Sql("INSERT INTO registro_tools (NOMBRE, CORREO, FILES) VALUES ('Prueba', @p0, 10)", correo)
         Ajustar("correo", correo)
@@ -114,7 +114,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J06_GenerarXls_ExportaLaRejilla()
+    Public Sub GenerarXls_ExportaLaRejilla()
         Dim hoja As String = Path.Combine(Path.GetTempPath(), "Poliza .csv")
         File.Delete(hoja)
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
@@ -144,7 +144,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J07_GuardarBorrador_EscribeLaRejillaSeparadaPorPuntoYComa()
+    Public Sub GuardarBorrador_EscribeLaRejillaSeparadaPorPuntoYComa()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         AbrirVentana(mdi)
         AbrirXml(mdi, "cfdi32.xml")
@@ -158,7 +158,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J08_AbrirBorrador_DevuelveLaRejilla()
+    Public Sub AbrirBorrador_DevuelveLaRejilla()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi)
         AbrirXml(mdi, "cfdi33.xml")
@@ -172,7 +172,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J09_XmlAPdf_EscribeUnPdfJuntoAlXml()
+    Public Sub XmlAPdf_EscribeUnPdfJuntoAlXml()
         Dim xml As String = Path.Combine(Carpeta, "cfdi33.xml")
         File.Copy(Path.Combine(Datos, "cfdi33.xml"), xml)
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
@@ -196,7 +196,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J10_ConfiguracionPdf_GuardaPlantillaYLogo()
+    Public Sub ConfiguracionPdf_GuardaPlantillaYLogo()
         Dim logo As String = Path.Combine(Carpeta, "logo.png")
         File.Copy(Path.Combine(Datos, "logo.png"), logo)
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
@@ -216,7 +216,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J11_NumCuentas_GuardaYCargaLasCuentas()
+    Public Sub NumCuentas_GuardaYCargaLasCuentas()
         Dim mdi As mdiXmlToTxt = Iniciar()
         mdi.btnNumCuentas.PerformClick()
         Dim cajasDe = Function(f As frmNumCuentas) New TextBox() {f.txtCuentaImporte, f.txtCuentaBanco, f.txtCuentaIva, f.txtCuentaIsr, f.txtCuentaIeps, f.txtIvaRetenciones, f.txtIsrRetenciones, f.txtIepsRetenciones}
@@ -234,7 +234,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J12_FormaDePago_ResumeYEscribeElReporte()
+    Public Sub FormaDePago_ResumeYEscribeElReporte()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         AbrirVentana(mdi)
         AbrirXml(mdi, "cfdi32.xml", "cfdi33.xml")
@@ -251,7 +251,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J13_Edicion_AgregaFilaYCalcula()
+    Public Sub Edicion_AgregaFilaYCalcula()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi)
         Clic(mdi.btnAgregarFila)
@@ -269,7 +269,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J14_Rejilla_ColoreaElBalanceDelRenglon()
+    Public Sub Rejilla_ColoreaElBalanceDelRenglon()
         Dim mdi As mdiXmlToTxt = IniciarRegistrado()
         Dim ventana As frmXmlToTxt = AbrirVentana(mdi)
         ' A header click on the empty grid; Mono raises no CellClick for headers, Windows does.
@@ -291,7 +291,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J15_Registro_GuardaElUsuario()
+    Public Sub Registro_GuardaElUsuario()
         Dim correo As String = CorreoNuevo()
         Dim mdi As mdiXmlToTxt = Iniciar()
         mdi.btnRegistro.PerformClick()
@@ -308,7 +308,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J16_Reactivacion_RevisaLaClaveDeRegTxt()
+    Public Sub Reactivacion_RevisaLaClaveDeRegTxt()
         Dim datos As String = "equipo/Ana/55/ana@prueba.example"
         Ajustar("clave", datos)
         Formas.frmCargar.Show()
@@ -322,7 +322,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J17_AcercaDe_MuestraLicenciaYFiles()
+    Public Sub AcercaDe_MuestraLicenciaYFiles()
         Dim correo As String = CorreoNuevo()
         Dim mdi As mdiXmlToTxt = Iniciar()
         Dim etiquetas As New List(Of String)
@@ -340,13 +340,13 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J18_Contacto_MuestraElSoporte()
+    Public Sub Contacto_MuestraElSoporte()
         Dim mensajes As List(Of String) = Clic(Iniciar().btnContacto)
         Assert.StartsWith("Soporte en" & vbCr & "soporte@empresa.example", mensajes.Single())
     End Sub
 
     <Fact>
-    Public Sub J19_Tutorial_SeAbreDentroDeLaVentanaPrincipal()
+    Public Sub Tutorial_SeAbreDentroDeLaVentanaPrincipal()
         Dim mdi As mdiXmlToTxt = Iniciar()
         mdi.btnTutorial.PerformClick()
         Dim tutorial As frmTutorial = Formas.frmTutorial
@@ -359,7 +359,7 @@ Public Class TrabajosTests
     End Sub
 
     <Fact>
-    Public Sub J20_Salir_TerminaElPrograma()
+    Public Sub Salir_TerminaElPrograma()
         Dim mdi As mdiXmlToTxt = Iniciar()
         Assert.Contains(mdi.btnSalir, mdi.rbnXml.OrbDropDown.MenuItems.Cast(Of ToolStripItem)())
         mdi.btnSalir.PerformClick()
